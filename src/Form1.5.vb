@@ -371,27 +371,27 @@ Partial Public Class Form1
         simPROSupplierInvoices = Nothing
 
         Select Case SearchDialog.Mode
-            Case SearchDialog.SearchMode.byClientNameEmailPO
+            Case SearchDialog.SearchMode.Client
                 Load_Clients("AccRecContactSearch", SelectedCompanyNo, SearchDialogString)
                 ClientCountLabel.Text = Count_Clients.ToString
                 LoadToReviewList_Clients()
 
-            Case SearchDialog.SearchMode.bySupplierNameEmailPO
+            Case SearchDialog.SearchMode.Supplier
                 Load_Suppliers("AccPayContactSearch", SelectedCompanyNo, SearchDialogString)
                 SupplierCountLabel.Text = Count_Suppliers.ToString
                 LoadToReviewList_Suppliers()
 
-            Case SearchDialog.SearchMode.byClientInvNo
+            Case SearchDialog.SearchMode.ClientInvoice
                 Load_DrInvoices("AccRecInvoiceSearch", SelectedCompanyNo, SearchDialogString)
                 DrInvCountLabel.Text = Count_DrInvoices.ToString
                 LoadToReviewList_ClientInvoices()
 
-            Case SearchDialog.SearchMode.byClientPayNo
+            Case SearchDialog.SearchMode.ClientPayment
                 Load_DrPayments("AccRecPaymentSearch", SelectedCompanyNo, SearchDialogString)
                 DrPayCountLabel.Text = Count_DrPayments.ToString
                 LoadToReviewList_ClientPayments()
 
-            Case SearchDialog.SearchMode.bySupplierInvNo
+            Case SearchDialog.SearchMode.SupplierInvoice
                 Load_CrInvoices("AccPayInvoiceSearch", SelectedCompanyNo, SearchDialogString)
                 SuppInvCountLabel.Text = Count_CrInvoices.ToString
                 LoadToReviewList_SupplierInvoices()
