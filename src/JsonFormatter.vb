@@ -33,12 +33,12 @@ Public Class JsonFormatter
                     Output.Append(C)
                 Case "{"c, "["c
                     Depth += 1
-                    Output.Append(C).AppendLine().Append(NewLineIndent(Depth))
+                    Output.Append(C).Append(vbNewLine).Append(Indentation(Depth))
                 Case "}"c, "]"c
                     Depth -= 1
-                    Output.AppendLine().Append(NewLineIndent(Depth)).Append(C)
+                    Output.Append(vbNewLine).Append(Indentation(Depth)).Append(C)
                 Case ","c
-                    Output.Append(C).AppendLine().Append(NewLineIndent(Depth))
+                    Output.Append(C).Append(vbNewLine).Append(Indentation(Depth))
                 Case ":"c
                     Output.Append(": ")
                 Case " "c, ControlChars.Tab, ControlChars.Cr, ControlChars.Lf
@@ -51,7 +51,7 @@ Public Class JsonFormatter
         Return Output.ToString()
     End Function
 
-    Private Shared Function NewLineIndent(ByVal Depth As Integer) As String
+    Private Shared Function Indentation(ByVal Depth As Integer) As String
         Return String.Concat(Enumerable.Repeat(Indent, Math.Max(Depth, 0)))
     End Function
 

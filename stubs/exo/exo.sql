@@ -1,0 +1,67 @@
+-- Stand-in for the MYOB EXO database (on MariaDB): the EXO tables and columns that syreDex and
+-- its Database Additions read or write, EXO's GET_PROFILE_VALUE, and plain seed rows. The
+-- periods are made from today's date when this is loaded.
+
+CREATE TABLE GENERAL_INFO (USERNAME varchar(60), SOFTWARE_VERSION int);
+CREATE TABLE GL_CONTROL (BSBRANCH int, DEF_SALES int, SUB_DEF_SALES int, DEF_PURCH int, SUB_DEF_PURCH int, BANK01 int, SUB_BANK01 int);
+CREATE TABLE GLACCS (ACCNO int PRIMARY KEY, NAME varchar(40));
+CREATE TABLE GLSUBACCS (ACCNO int, SUBACCNO int, NAME varchar(40), PRIMARY KEY (ACCNO, SUBACCNO));
+CREATE TABLE BRANCHES (BRANCHNO int PRIMARY KEY, NAME varchar(40));
+CREATE TABLE STAFF (STAFFNO int PRIMARY KEY, NAME varchar(40), ISACTIVE char(1));
+CREATE TABLE TAX_RATES (SEQNO int PRIMARY KEY, NAME varchar(40), RATE double, KEY_POINT varchar(10));
+CREATE TABLE PAYMENT_TYPES (PTNO int PRIMARY KEY, PTDESC varchar(30));
+CREATE TABLE PERIOD_STATUS (LEDGER char(1), SEQNO int, START_DATE date, END_DATE date, AGE int, LOCKED char(1), PRIMARY KEY (LEDGER, SEQNO));
+CREATE TABLE PROFILE_VALUES (NAME varchar(60) PRIMARY KEY, VALUE varchar(255));
+CREATE TABLE STOCK_ITEMS (STOCKCODE varchar(23) PRIMARY KEY, DESCRIPTION varchar(40), SALES_GL_CODE int, SALES_GLSUBCODE int,
+  PURCH_GL_CODE int, PURCH_GLSUBCODE int, BRANCHNO int DEFAULT 0);
+CREATE TABLE DR_ACCS (ACCNO int AUTO_INCREMENT PRIMARY KEY, NAME varchar(50), ALPHACODE varchar(50),
+  ADDRESS1 varchar(50), ADDRESS2 varchar(50), ADDRESS3 varchar(50), ADDRESS4 varchar(50), ADDRESS5 varchar(50), POST_CODE varchar(50),
+  DELADDR1 varchar(50), DELADDR2 varchar(50), DELADDR3 varchar(50), DELADDR4 varchar(50), DELADDR5 varchar(50), DELADDR6 varchar(50),
+  PHONE varchar(50), FAX varchar(50), EMAIL varchar(100), NOTES text, TAXREG varchar(50), WEBSITE varchar(50));
+CREATE TABLE CR_ACCS LIKE DR_ACCS;
+ALTER TABLE CR_ACCS ADD ACCGROUP int DEFAULT 0, ADD BSBNO varchar(50), ADD BANK_ACCOUNT varchar(50), ADD BANK_ACC_NAME varchar(50);
+-- TRANSTYPE 1 is an invoice (a credit has negative amounts), 4 a payment.
+CREATE TABLE DR_TRANS (SEQNO int AUTO_INCREMENT PRIMARY KEY, ACCNO int, TRANSTYPE int, TRANSDATE date, DUEDATE date, INVNO varchar(50),
+  REF1 varchar(50), REF2 varchar(50), SUBTOTAL double, TAXTOTAL double, AMOUNT double, ALLOCATEDBAL double DEFAULT 0, STAFFNO int,
+  PAYTYPE int, PERIOD_SEQNO int, BRANCHNO int, CURRENCYNO int, EXCHRATE double, GLCODE int, GLSUBCODE int);
+CREATE TABLE CR_TRANS (SEQNO int AUTO_INCREMENT PRIMARY KEY, ACCNO int, TRANSTYPE int, TRANSDATE date, DUEDATE date, INVNO varchar(50),
+  REF1 varchar(50), REF2 varchar(50), SUBTOTAL double, TAXTOTAL double, MANUAL_ROUNDING double, AMOUNT double, STAFFNO int,
+  PERIOD_SEQNO int, BRANCHNO int);
+CREATE TABLE DR_INVLINES (SEQNO int AUTO_INCREMENT PRIMARY KEY, HDR_SEQNO int, ACCNO int, INVNO varchar(50), STOCKCODE varchar(23),
+  DESCRIPTION varchar(50), QUANTITY double, UNITPRICE double, UNITCOST double, LINETOTAL double, TAXRATE_NO int, TRANSDATE date,
+  BRANCHNO int, GLCODE int, GLSUBCODE int);
+CREATE TABLE CR_INVLINES (SEQNO int AUTO_INCREMENT PRIMARY KEY, HDR_SEQNO int, ACCNO int, INVNO varchar(50), STOCKCODE varchar(23),
+  LINKED_STOCKCODE varchar(23), DESCRIPTION varchar(50), QUANTITY double, UNITPRICE double, LINETOTAL double, TAXRATE_NO int,
+  TRANSDATE date, BRANCHNO int, GLCODE int, GLSUBCODE int);
+CREATE TABLE DR_ALLOCATIONS (SEQNO int AUTO_INCREMENT PRIMARY KEY, PAYMENT_SEQNO int, INVOICE_SEQNO int, ALLOCDATE date, AMOUNT double);
+
+CREATE PROCEDURE GET_PROFILE_VALUE(p_Name varchar(60), OUT p_Value varchar(255))
+  SET p_Value = (SELECT VALUE FROM PROFILE_VALUES WHERE NAME = p_Name);
+
+INSERT INTO GENERAL_INFO VALUES ('Stand-in Plumbing Pty Ltd', 8100);
+INSERT INTO GL_CONTROL VALUES (0, 4000, 0, 5000, 0, 1000, 0);
+INSERT INTO GLACCS VALUES (1000, 'Bank'), (1100, 'Second Bank'), (4000, 'Sales'), (4100, 'Service Income'), (5000, 'Purchases'), (5100, 'Subcontractors');
+INSERT INTO GLSUBACCS VALUES (1000, 0, 'Bank'), (1100, 0, 'Second Bank'), (4000, 0, 'Sales'), (4100, 0, 'Service Income'), (4100, 10, 'Service Income - Maintenance'),
+  (5000, 0, 'Purchases'), (5100, 0, 'Subcontractors'), (5100, 20, 'Subcontractors - Electrical');
+INSERT INTO BRANCHES VALUES (0, 'Head Office'), (1, 'North'), (2, 'South');
+INSERT INTO STAFF VALUES (1, 'Administrator', 'Y'), (2, 'simPRO Interface', 'Y'), (3, 'Former Staff', 'N');
+INSERT INTO TAX_RATES VALUES (1, 'GST on Sales', 10, 'G1'), (2, 'GST Free Sales', 0, 'G3'), (3, 'GST on Purchases', 10, 'G11'), (4, 'GST Free Purchases', 0, 'G11w');
+INSERT INTO PAYMENT_TYPES VALUES (1, 'Cash'), (2, 'Cheque'), (3, 'EFT'), (4, 'Credit Card');
+INSERT INTO PROFILE_VALUES VALUES ('ADDITIONAL_POSTAL_ADDRESS_ROW', 'Y');
+INSERT INTO STOCK_ITEMS (STOCKCODE, DESCRIPTION, SALES_GL_CODE, SALES_GLSUBCODE, PURCH_GL_CODE, PURCH_GLSUBCODE) VALUES
+  ('Freight', 'Freight', 4000, 0, 5000, 0), ('RestockFee', 'Restocking Fee', 4000, 0, 5000, 0);
+INSERT INTO DR_ACCS (NAME, ADDRESS1, ADDRESS2, ADDRESS3, POST_CODE, PHONE, EMAIL, TAXREG) VALUES
+  ('Harbour Cafe', '1 Wharf St', 'Sydney', 'NSW', '2000', '02 9000 0001', 'cafe@example.com', '11 111 111 111'),
+  ('Riverside School', 'PO Box 7', 'Parramatta', 'NSW', '2150', '02 9000 0002', 'office@example.org', '');
+INSERT INTO CR_ACCS (NAME, ADDRESS1, ADDRESS2, ADDRESS3, POST_CODE, PHONE, EMAIL, BANK_ACC_NAME, BSBNO, BANK_ACCOUNT) VALUES
+  ('Coastal Pipe Supplies', '9 Mill Rd', 'Botany', 'NSW', '2019', '02 9000 0003', 'sales@example.net', 'Coastal Pipe', '062000', '12345678');
+
+-- Monthly periods for each ledger from 2000 to three months ahead: Age 0 is this month, past
+-- months count up, future months are negative; periods over three years old are locked.
+INSERT INTO PERIOD_STATUS (LEDGER, SEQNO, START_DATE, END_DATE, AGE, LOCKED)
+WITH RECURSIVE MONTHS (N) AS (SELECT 0 UNION ALL SELECT N + 1 FROM MONTHS WHERE N < 400)
+SELECT L.LEDGER, M.N + 1, DATE_ADD('2000-01-01', INTERVAL M.N MONTH), LAST_DAY(DATE_ADD('2000-01-01', INTERVAL M.N MONTH)),
+  TIMESTAMPDIFF(MONTH, DATE_ADD('2000-01-01', INTERVAL M.N MONTH), DATE_FORMAT(CURDATE(), '%Y-%m-01')),
+  IF(TIMESTAMPDIFF(MONTH, DATE_ADD('2000-01-01', INTERVAL M.N MONTH), DATE_FORMAT(CURDATE(), '%Y-%m-01')) > 36, 'Y', 'N')
+FROM MONTHS M CROSS JOIN (SELECT 'D' AS LEDGER UNION SELECT 'C' UNION SELECT 'G') L
+WHERE DATE_ADD('2000-01-01', INTERVAL M.N MONTH) <= DATE_ADD(CURDATE(), INTERVAL 3 MONTH);
