@@ -1991,8 +1991,8 @@ Partial Public Class Form1
         '
         'InternetConnectivityGroupBox
         '
-        Me.InternetConnectivityGroupBox.Controls.Add(Me.PictureBox4)
-        Me.InternetConnectivityGroupBox.Controls.Add(Me.Button2)
+        Me.InternetConnectivityGroupBox.Controls.Add(Me.InternetConnectivityPictureBox)
+        Me.InternetConnectivityGroupBox.Controls.Add(Me.InternetTestButton)
         Me.InternetConnectivityGroupBox.Location = New System.Drawing.Point(377, 21)
         Me.InternetConnectivityGroupBox.Name = "InternetConnectivityGroupBox"
         Me.InternetConnectivityGroupBox.Size = New System.Drawing.Size(178, 65)

@@ -255,7 +255,7 @@ Partial Public Class Form1
         Cursor = Cursors.Default
 
     End Sub
-    Private Sub InternetTestButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub InternetTestButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InternetTestButton.Click
         If IsInternetConnectionAvailable(InternetConnectivityTestURL) Then
             InternetConnectivityPictureBox.Image = ImageList1.Images(2)
         Else

@@ -90,6 +90,32 @@ Module TestSupport
     End Sub
 
     ''' <summary>
+    ''' Runs Action, answering each message box the program shows as a user would, with the button
+    ''' of that text (or a box's only button), and gives back the boxes' texts.
+    ''' </summary>
+    Public Function AnsweringMessageBoxes(ByVal Answer As String, ByVal Action As Action) As List(Of String)
+        Dim Texts As New List(Of String)
+        Dim Answered As New HashSet(Of Form)
+        Dim Clicker As New Timer With {.Interval = 50}
+        AddHandler Clicker.Tick,
+            Sub()
+                For Each Box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.GetType().Name = "MessageBoxForm" AndAlso Answered.Add(F)).ToList()
+                    Texts.Add(CStr(Box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Box)))
+                    Dim Buttons = Box.Controls.OfType(Of Button)()
+                    Dim Button As Button = If(Buttons.FirstOrDefault(Function(B) B.Text = Answer), Buttons.First())
+                    Button.PerformClick()
+                Next
+            End Sub
+        Clicker.Start()
+        Try
+            Action()
+        Finally
+            Clicker.Dispose()
+        End Try
+        Return Texts
+    End Function
+
+    ''' <summary>
     ''' A value read straight from the EXO stand-in.
     ''' </summary>
     Public Function EXOValue(ByVal Sql As String) As Object
