@@ -100,15 +100,9 @@ End Class
 
 Public Class SearchDialogTests
     Private Function SearchString(ByVal Mode As SearchDialog.SearchMode, ByVal Text As String, Optional ByVal FirstDate As Date = Nothing, Optional ByVal LastDate As Date = Nothing) As String
-        syreDex.My.MyProject.Forms.SearchDialog = Nothing
-        Dim Dialog = syreDex.My.MyProject.Forms.SearchDialog
+        Dim Dialog = NewSearchDialog()
         Dialog.Mode = Mode
-        Dialog.EntityTextBox.Text = Text
-        Dialog.DateRangeCheckBox.Checked = FirstDate <> Nothing
-        If FirstDate <> Nothing Then
-            Dialog.FirstDateIssuedDateTimePicker.Value = FirstDate
-            Dialog.LastDateIssuedDateTimePicker.Value = LastDate
-        End If
+        FillSearchDialog(Dialog, Text, FirstDate, LastDate)
         Handle(Dialog, "OK_Button_Click")
         Return syreDex.My.MyProject.Forms.Form1.SearchDialogString
     End Function

@@ -127,16 +127,10 @@ Public Class SimproSearchTests
     ''' OK pressed.
     ''' </summary>
     Private Function Search(ByVal Form As syreDex.Form1, ByVal Pick As Func(Of SearchDialog, RadioButton), ByVal Text As String, Optional ByVal FirstDate As Date = Nothing, Optional ByVal LastDate As Date = Nothing) As List(Of String)
-        syreDex.My.MyProject.Forms.SearchDialog = Nothing
-        Dim Dialog = syreDex.My.MyProject.Forms.SearchDialog
+        Dim Dialog = NewSearchDialog()
         AddHandler Dialog.Shown, Sub()
                                      Pick(Dialog).Checked = True
-                                     Dialog.EntityTextBox.Text = Text
-                                     Dialog.DateRangeCheckBox.Checked = FirstDate <> Nothing
-                                     If FirstDate <> Nothing Then
-                                         Dialog.FirstDateIssuedDateTimePicker.Value = FirstDate
-                                         Dialog.LastDateIssuedDateTimePicker.Value = LastDate
-                                     End If
+                                     FillSearchDialog(Dialog, Text, FirstDate, LastDate)
                                      Dialog.OK_Button.PerformClick()
                                  End Sub
         Handle(Form, "SearchButton_Click")

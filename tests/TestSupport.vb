@@ -115,6 +115,23 @@ Module TestSupport
         Return Texts
     End Function
 
+    Public Function NewSearchDialog() As syreDex.SearchDialog
+        syreDex.My.MyProject.Forms.SearchDialog = Nothing
+        Return syreDex.My.MyProject.Forms.SearchDialog
+    End Function
+
+    ''' <summary>
+    ''' Types the search text, and the date range when one is given, into the Search dialog.
+    ''' </summary>
+    Public Sub FillSearchDialog(ByVal Dialog As syreDex.SearchDialog, ByVal Text As String, ByVal FirstDate As Date, ByVal LastDate As Date)
+        Dialog.EntityTextBox.Text = Text
+        Dialog.DateRangeCheckBox.Checked = FirstDate <> Nothing
+        If FirstDate <> Nothing Then
+            Dialog.FirstDateIssuedDateTimePicker.Value = FirstDate
+            Dialog.LastDateIssuedDateTimePicker.Value = LastDate
+        End If
+    End Sub
+
     ''' <summary>
     ''' A value read straight from the EXO stand-in.
     ''' </summary>
