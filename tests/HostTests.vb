@@ -7,8 +7,9 @@ Public Class HostTests
         Assert.True(IsInternetConnectionAvailable(simPROServerURL & "/api/"))
         Assert.False(IsInternetConnectionAvailable("http://127.0.0.1:9/"))
 
-        ' The Debug tab's button is in its group and runs the test.
+        ' The Debug tab's button is in its group and runs the test (here against this machine).
         Dim Form = StartProgram()
+        GetType(syreDex.Form1).GetField("InternetConnectivityTestURL", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(Form, simPROServerURL & "/api/")
         Assert.Same(Form.InternetConnectivityGroupBox, Form.InternetTestButton.Parent)
         Assert.Same(Form.InternetConnectivityGroupBox, Form.InternetConnectivityPictureBox.Parent)
         Dim Blank = Form.InternetConnectivityPictureBox.Image
