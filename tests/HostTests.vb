@@ -19,14 +19,42 @@ Public Class HostTests
 
     <Fact>
     Public Sub DoubleClickingTheDatabaseLabelOpensTheIniFileInNotepad()
+        Dim Opened As String = OpenedLog()
+        Handle(syreDex.My.MyProject.Forms.Form1, "DatabaseLabel_Click")
+        Assert.Equal("notepad.exe " & IniFileName & vbLf, WaitForLines(Opened, 1))
+    End Sub
+
+    <Fact>
+    Public Sub TheLoginTestAndRegistrationLinksOpenTheirAddresses()
+        Dim Opened As String = OpenedLog()
+        Dim Form As New syreDex.Form1()
+        Form.simPROServerTextBox.Text = simPROServerURL
+        ClickLink(Form.simPROLoginTestLinkLabel)
+        Assert.Equal("xdg-open " & simPROServerURL & "/" & vbLf, WaitForLines(Opened, 1))
+        Dim Dialog As New syreDex.RegistrationDialog()
+        Dialog.Show()
+        ClickLink(Dialog.LinkLabel1)
+        Assert.True(Dialog.Visible)
+        Dialog.Close()
+        Assert.EndsWith(vbLf & "xdg-open www.northwind-advisory.example" & vbLf, WaitForLines(Opened, 2))
+    End Sub
+
+    Private Function OpenedLog() As String
         Dim Opened As String = IO.Path.GetTempFileName()
         Environment.SetEnvironmentVariable("SYREDEX_OPENED", Opened)
         Environment.SetEnvironmentVariable("PATH", IO.Path.Combine(StubsFolder(), "hosts") & ":" & Environment.GetEnvironmentVariable("PATH"))
-        Handle(syreDex.My.MyProject.Forms.Form1, "DatabaseLabel_Click")
+        Return Opened
+    End Function
+
+    Private Sub ClickLink(ByVal Link As Windows.Forms.LinkLabel)
+        GetType(Windows.Forms.LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Link, {New Windows.Forms.LinkLabelLinkClickedEventArgs(Link.Links(0))})
+    End Sub
+
+    Private Function WaitForLines(ByVal Opened As String, ByVal Count As Integer) As String
         For i As Integer = 1 To 50
-            If IO.File.ReadAllText(Opened).Length > 0 Then Exit For
+            If IO.File.ReadAllLines(Opened).Length >= Count Then Exit For
             Threading.Thread.Sleep(100)
         Next
-        Assert.Equal("notepad.exe " & IniFileName & vbLf, IO.File.ReadAllText(Opened))
-    End Sub
+        Return IO.File.ReadAllText(Opened)
+    End Function
 End Class

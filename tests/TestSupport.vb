@@ -33,7 +33,7 @@ Module TestSupport
     ''' </summary>
     Public Sub FreshStandIns(Optional ByVal WithAdditions As Boolean = True)
         Dim Start As New ProcessStartInfo("bash", """" & IO.Path.Combine(StubsFolder(), "start.sh") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using Script As Process = Process.Start(Start)
+        Using Script As System.Diagnostics.Process = System.Diagnostics.Process.Start(Start)
             Script.StandardOutput.ReadToEnd()
             Script.WaitForExit()
             Assert.Equal(0, Script.ExitCode)
