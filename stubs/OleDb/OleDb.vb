@@ -203,14 +203,11 @@ Namespace Global.System.Data.OleDb
         End Function
 
         ''' <summary>
-        ''' A column's value by name, in any letter case, as SQL Server's collation matches it.
+        ''' A column's value by name, in any letter case (MySqlConnector matches names so).
         ''' </summary>
         Default Public ReadOnly Property Item(ByVal Name As String) As Object
             Get
-                For i As Integer = 0 To Reader.FieldCount - 1
-                    If String.Equals(Reader.GetName(i), Name, StringComparison.OrdinalIgnoreCase) Then Return Reader.GetValue(i)
-                Next
-                Throw New IndexOutOfRangeException(Name)
+                Return Reader(Name)
             End Get
         End Property
 
