@@ -168,10 +168,10 @@ Partial Public Class Form1
             Parameter2Label.Text = CommandLineParameter2    'v4.3.0'
             ' LCase makes the match case-insensitive, so "AUTO" also triggers it.
             If LCase(CommandLineParameter2) = "auto" Then
-                ' An unattended run loads, posts, then closes the form. PostToEXOButton_Click
-                ' itself reloads the list before returning.
+                ' An unattended run loads, posts while Post to EXO is enabled, then closes the
+                ' form. PostToEXOButton_Click itself reloads the list before returning.
                 LoadButton_Click(Nothing, Nothing)
-                PostToEXOButton_Click(Nothing, Nothing)
+                If PostToEXOButton.Enabled Then PostToEXOButton_Click(Nothing, Nothing)
                 Me.Close()
             End If
         End If
@@ -309,6 +309,8 @@ Partial Public Class Form1
         DatabaseLabel.Text = "EXO database:" & EXOSQLServer & "\" & EXOSQLDatabaseName _
         & " br:" & EXOBranchNo.ToString & ".  simPRO Company ID:" & SelectedCompanyNo.ToString
 
+        EXOVersion = GetEXOVersion(EXOSQLConnectionString)
+        EXOVersionOK = EXOVersion >= Minimum_EXO_DB_Version
         If EXOVersionOK Then  'v1.2.7'
             simPROInterfaceVersion = GetsyreDexVersion(EXOSQLConnectionString)
             simPROIfDBVerLabel.Text = simPROInterfaceVersion.ToString
@@ -319,8 +321,8 @@ Partial Public Class Form1
             MessageBox.Show(ConfigurationMessage, "syreDex - EXO Version")
         End If
         ' An empty company name means the EXO connection returned no company, so posting is
-        ' disabled.
-        If MYOBEXOCompanyNameLabel.Text = "" Then
+        ' disabled, as it is below the minimum EXO or interface version.
+        If MYOBEXOCompanyNameLabel.Text = "" Or Not EXOVersionOK Or simPROInterfaceVersion < Minimum_simPRO_DB_Interface_Version Then
             PostToEXOButton.Enabled = False
         Else
             PostToEXOButton.Enabled = True

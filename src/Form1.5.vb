@@ -64,8 +64,10 @@ Partial Public Class Form1
             Dim EXOSQLConnection As New OleDbConnection(EXOSQLConnectionString)
             Execute_EmbeddedSQLScriptFile("SQL Scripts.1.0.txt", EXOSQLConnection)
 
-            ' The version is read again after the script so the label shows what is now installed.
-            simPROIfDBVerLabel.Text = GetsyreDexVersion(EXOSQLConnectionString)
+            ' The version is read again after the script so the label and the posting checks see
+            ' what is now installed.
+            simPROInterfaceVersion = GetsyreDexVersion(EXOSQLConnectionString)
+            simPROIfDBVerLabel.Text = simPROInterfaceVersion.ToString
 
             Me.Cursor = Cursors.Default
             UpdateInterfaceDBVerButton.Enabled = True
@@ -496,13 +498,13 @@ Partial Public Class Form1
             Dim SQLcmd As New OleDbCommand(SQLstmt, DBConnection)
             reader = SQLcmd.ExecuteReader()
             While reader.Read()
-                ' If the count query fails, the empty Catch leaves Count at 0, and the warning
+                ' If the count query fails, its error is shown, Count stays 0, and the warning
                 ' still appears with 0.
                 Count = reader("Count")
             End While
             reader.Close()
-        Catch
-
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "SQL Error Message", MessageBoxButtons.OK)
         End Try
 
         ' The connection is closed before the confirmation box, so it is not held open while the
@@ -587,13 +589,13 @@ Partial Public Class Form1
             Dim SQLcmd As New OleDbCommand(SQLstmt, DBConnection)
             reader = SQLcmd.ExecuteReader()
             While reader.Read()
-                ' If the count query fails, the empty Catch leaves Count at 0, and the warning
+                ' If the count query fails, its error is shown, Count stays 0, and the warning
                 ' still appears with 0.
                 Count = reader("Count")
             End While
             reader.Close()
-        Catch
-
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "SQL Error Message", MessageBoxButtons.OK)
         End Try
 
         ' The connection is closed before the confirmation box and reopened only on OK, so it is

@@ -400,8 +400,8 @@ Module Module_EXO
         strSQL += "Declare @Ref1 varchar(50) set @Ref1= " & Clean(Ref1) & vbCrLf
         strSQL += "Declare @Ref2 varchar(50) set @Ref2= " & Clean(Ref2) & vbCrLf
         ' The empty string arguments fill positional slots between DueDate and X_SIMPRO_ID.
-        ' Amounts are written with Double.ToString.
-        strSQL += "exec RALNONO_Create_DrInv_Hdr_Record " & AccNo.ToString & ",'" & Transdate.ToString("yyyyMMdd") & "',@InvNo,@Ref1,@Ref2," & SubTotal.ToString & "," & TaxTotal.ToString & "," & StaffNo.ToString & ",'" & DueDate.ToString("yyyyMMdd") & "','','','','','','','" & Replace(X_SIMPRO_ID, "'", "''") & "'," & CompanyNo.ToString & "," & GLBranch.ToString & ",@SeqNo  OUTPUT" & vbCrLf
+        ' Amounts are written in the invariant culture, so a decimal comma never splits one.
+        strSQL += "exec RALNONO_Create_DrInv_Hdr_Record " & AccNo.ToString & ",'" & Transdate.ToString("yyyyMMdd") & "',@InvNo,@Ref1,@Ref2," & SubTotal.ToString(Globalization.CultureInfo.InvariantCulture) & "," & TaxTotal.ToString(Globalization.CultureInfo.InvariantCulture) & "," & StaffNo.ToString & ",'" & DueDate.ToString("yyyyMMdd") & "','','','','','','','" & Replace(X_SIMPRO_ID, "'", "''") & "'," & CompanyNo.ToString & "," & GLBranch.ToString & ",@SeqNo  OUTPUT" & vbCrLf
 
         strSQL += "Select @Seqno as SeqNo"
         Dim oCmd = New OleDb.OleDbCommand(strSQL, cn)
@@ -441,7 +441,7 @@ Module Module_EXO
         StrSQL += "Declare @InvNo varchar(50) set @InvNo= " & Clean(INVNO) & vbCrLf
         StrSQL += "Declare @STOCKCODE varchar(50) set @STOCKCODE= " & Clean(STOCKCODE) & vbCrLf
         StrSQL += "Declare @DESCRIPTION varchar(50) set @DESCRIPTION= " & Clean(DESCRIPTION) & vbCrLf
-        StrSQL += "exec RALNONO_Create_DrInv_StockLine_Record " & AccNo.ToString & ",@InvNo," & HDR_SEQNO.ToString & ",@STOCKCODE,@DESCRIPTION," & QUANTITY.ToString & "," & UNITPRICE.ToString & "," & UNITCOST.ToString & "," & TAXRATE_NO.ToString & ",'" & TransDate.ToString("yyyyMMdd") & "'," & Analysis & "," & GLBranch & "," & GLSubcode & ",@SeqNo  OUTPUT" & vbCrLf
+        StrSQL += "exec RALNONO_Create_DrInv_StockLine_Record " & AccNo.ToString & ",@InvNo," & HDR_SEQNO.ToString & ",@STOCKCODE,@DESCRIPTION," & QUANTITY.ToString(Globalization.CultureInfo.InvariantCulture) & "," & UNITPRICE.ToString(Globalization.CultureInfo.InvariantCulture) & "," & UNITCOST.ToString(Globalization.CultureInfo.InvariantCulture) & "," & TAXRATE_NO.ToString & ",'" & TransDate.ToString("yyyyMMdd") & "'," & Analysis & "," & GLBranch & "," & GLSubcode & ",@SeqNo  OUTPUT" & vbCrLf
         StrSQL += "Select @Seqno as SeqNo"
         Dim oCmd = New OleDb.OleDbCommand(StrSQL, cn)
         Dim oDr = oCmd.ExecuteReader()
@@ -471,8 +471,8 @@ Module Module_EXO
         Dim strSQL As String = "Declare @SeqNo int " & vbCrLf
         strSQL += "Declare @InvNo varchar(50) set @InvNo= " & Clean(InvNo) & vbCrLf
         strSQL += "Declare @Ref2 varchar(50) set @Ref2= " & Clean(Ref2) & vbCrLf
-        strSQL += "exec RALNONO_Create_Dr_Payment " & AccNo.ToString & ",'" & Transdate.ToString("yyyyMMdd") & "'," & PayType.ToString & ",@InvNo,@Ref2," & Amount.ToString & "," & _
-                "" & Branchno.ToString & "," & Currencyno.ToString & "," & ExchangeRate.ToString & ",''," & SO_Seqno.ToString & "," & DepositStatus.ToString & ",'" & Replace(X_SIMPRO_ID, "'", "''") & "'," & GLCode.ToString & "," & GLSubCode.ToString & "," & CompanyNo.ToString & ",@Seqno output "
+        strSQL += "exec RALNONO_Create_Dr_Payment " & AccNo.ToString & ",'" & Transdate.ToString("yyyyMMdd") & "'," & PayType.ToString & ",@InvNo,@Ref2," & Amount.ToString(Globalization.CultureInfo.InvariantCulture) & "," & _
+                "" & Branchno.ToString & "," & Currencyno.ToString & "," & ExchangeRate.ToString(Globalization.CultureInfo.InvariantCulture) & ",''," & SO_Seqno.ToString & "," & DepositStatus.ToString & ",'" & Replace(X_SIMPRO_ID, "'", "''") & "'," & GLCode.ToString & "," & GLSubCode.ToString & "," & CompanyNo.ToString & ",@Seqno output "
         strSQL += "Select @Seqno as SeqNo" & vbCrLf
         Dim oCmd = New OleDb.OleDbCommand(strSQL, cn)
         Dim oDr = oCmd.ExecuteReader()
@@ -494,7 +494,7 @@ Module Module_EXO
         Dim cn As New OleDb.OleDbConnection(SQLConnectionString)
         cn.Open()
         Dim strSql As String = "Declare @AllocNo int " & vbCrLf
-        strSql += "exec RALNONO_Create_Dr_Allocation " & DrPaymentSeqno.ToString & "," & DrInvoiceSeqno.ToString & ",'" & AllocationDate.ToString("yyyyMMdd") & "'," & Amount.ToString & ", @AllocNo OUTPUT" & vbCrLf
+        strSql += "exec RALNONO_Create_Dr_Allocation " & DrPaymentSeqno.ToString & "," & DrInvoiceSeqno.ToString & ",'" & AllocationDate.ToString("yyyyMMdd") & "'," & Amount.ToString(Globalization.CultureInfo.InvariantCulture) & ", @AllocNo OUTPUT" & vbCrLf
         strSql += "Select @AllocNo as AllocNo"
         Dim oCmd = New OleDb.OleDbCommand(strSql, cn)
         Dim oDr = oCmd.ExecuteReader()
@@ -525,7 +525,7 @@ Module Module_EXO
         strSQL += "Declare @Ref1 varchar(50) set @Ref1= " & Clean(Ref1) & vbCrLf
         strSQL += "Declare @Ref2 varchar(50) set @Ref2= " & Clean(Ref2) & vbCrLf
 
-        strSQL += "exec RALNONO_Create_CrInv_Hdr_Record " & AccNo.ToString & ",'" & Transdate.ToString("yyyyMMdd") & "',@InvNo,@Ref1,@Ref2," & SubTotal.ToString & "," & TaxTotal.ToString & "," & ManualRounding.ToString & "," & StaffNo.ToString & ",'" & DueDate.ToString("yyyyMMdd") & "','" & Replace(X_SIMPRO_ID, "'", "''") & "'," & CompanyNo.ToString & "," & GLBranch.ToString & ",@SeqNo  OUTPUT" & vbCrLf
+        strSQL += "exec RALNONO_Create_CrInv_Hdr_Record " & AccNo.ToString & ",'" & Transdate.ToString("yyyyMMdd") & "',@InvNo,@Ref1,@Ref2," & SubTotal.ToString(Globalization.CultureInfo.InvariantCulture) & "," & TaxTotal.ToString(Globalization.CultureInfo.InvariantCulture) & "," & ManualRounding.ToString(Globalization.CultureInfo.InvariantCulture) & "," & StaffNo.ToString & ",'" & DueDate.ToString("yyyyMMdd") & "','" & Replace(X_SIMPRO_ID, "'", "''") & "'," & CompanyNo.ToString & "," & GLBranch.ToString & ",@SeqNo  OUTPUT" & vbCrLf
         strSQL += "Select @Seqno as SeqNo"
         Dim oCmd = New OleDb.OleDbCommand(strSQL, cn)
         Dim oDr = oCmd.ExecuteReader()
@@ -560,7 +560,7 @@ Module Module_EXO
         StrSQL += "Declare @InvNo varchar(50) set @InvNo= " & Clean(INVNO) & vbCrLf
         StrSQL += "Declare @STOCKCODE varchar(50) set @STOCKCODE= " & Clean(STOCKCODE) & vbCrLf
         StrSQL += "Declare @DESCRIPTION varchar(50) set @DESCRIPTION= " & Clean(DESCRIPTION) & vbCrLf
-        StrSQL += "exec RALNONO_Create_CrInv_StockLine_Record " & AccNo.ToString & ",@InvNo," & HDR_SEQNO.ToString & ",@STOCKCODE,@DESCRIPTION," & QUANTITY.ToString & "," & UNITPRICE.ToString & "," & TAXRATE_NO.ToString & ",'" & TransDate.ToString("yyyyMMdd") & "'," & GLBranch & ",@SeqNo  OUTPUT" & vbCrLf
+        StrSQL += "exec RALNONO_Create_CrInv_StockLine_Record " & AccNo.ToString & ",@InvNo," & HDR_SEQNO.ToString & ",@STOCKCODE,@DESCRIPTION," & QUANTITY.ToString(Globalization.CultureInfo.InvariantCulture) & "," & UNITPRICE.ToString(Globalization.CultureInfo.InvariantCulture) & "," & TAXRATE_NO.ToString & ",'" & TransDate.ToString("yyyyMMdd") & "'," & GLBranch & ",@SeqNo  OUTPUT" & vbCrLf
         StrSQL += "Select @Seqno as SeqNo"
         Dim oCmd = New OleDb.OleDbCommand(StrSQL, cn)
         Dim oDr = oCmd.ExecuteReader()
@@ -593,7 +593,7 @@ Module Module_EXO
         StrSQL += "Declare @DESCRIPTION varchar(50) set @DESCRIPTION= " & Clean(DESCRIPTION) & vbCrLf
         ' Linked_StockCode is quoted here with doubled apostrophes rather than passed through
         ' Clean.
-        StrSQL += "exec RALNONO_Create_CrInv_GLLine_Record " & AccNo.ToString & ",@InvNo," & HDR_SEQNO.ToString & "," & GLBranch.ToString & "," & GLCode.ToString & "," & GLSubCode.ToString & ",@DESCRIPTION," & QUANTITY.ToString & "," & UNITPRICE.ToString & "," & TAXRATE_NO.ToString & ",'" & TransDate.ToString("yyyyMMdd") & "','" & Replace(Linked_StockCode, "'", "''") & "',@SeqNo  OUTPUT" & vbCrLf
+        StrSQL += "exec RALNONO_Create_CrInv_GLLine_Record " & AccNo.ToString & ",@InvNo," & HDR_SEQNO.ToString & "," & GLBranch.ToString & "," & GLCode.ToString & "," & GLSubCode.ToString & ",@DESCRIPTION," & QUANTITY.ToString(Globalization.CultureInfo.InvariantCulture) & "," & UNITPRICE.ToString(Globalization.CultureInfo.InvariantCulture) & "," & TAXRATE_NO.ToString & ",'" & TransDate.ToString("yyyyMMdd") & "','" & Replace(Linked_StockCode, "'", "''") & "',@SeqNo  OUTPUT" & vbCrLf
         StrSQL += "Select @Seqno as SeqNo"
         Dim oCmd = New OleDb.OleDbCommand(StrSQL, cn)
         Dim oDr = oCmd.ExecuteReader()
@@ -865,6 +865,7 @@ Module Module_EXO
         While (oDr.Read())
             StaffNo = CType(oDr("StaffNo"), Integer)
         End While
+        oDr.Close()
 
         ' Runs second so that a name match overrides the plain minimum. A NULL here, meaning no
         ' name match, keeps the first result.
@@ -929,9 +930,9 @@ Module Module_EXO
         Dim strSql As String
         Select Case Ledger
             Case "C" 'Creditor Tax Accounts
-                strSql = "select top 1 seqno from tax_rates where RATE = " & TaxPercentage.ToString & " and KEY_POINT in ('G11','G11w') order by SEQNO desc"
+                strSql = "select top 1 seqno from tax_rates where RATE = " & TaxPercentage.ToString(Globalization.CultureInfo.InvariantCulture) & " and KEY_POINT in ('G11','G11w') order by SEQNO desc"
             Case "D" 'Debtor Tax Accounts
-                strSql = "select top 1 seqno from tax_rates where RATE = " & TaxPercentage.ToString & " and KEY_POINT in ('G1','G3') order by SEQNO desc"
+                strSql = "select top 1 seqno from tax_rates where RATE = " & TaxPercentage.ToString(Globalization.CultureInfo.InvariantCulture) & " and KEY_POINT in ('G1','G3') order by SEQNO desc"
             Case Else
                 ' Yields -99 through the same reader, so the loop below needs no special case for
                 ' an unknown ledger.

@@ -103,6 +103,13 @@ Module Module_DataTable
         GetsimPRO_ID = simPRODataView(RowIndex)("simPRO_ID")
     End Function
 
+    Private Sub LogLoadException(RecordType As String, simPRO_ID As String, ex As Exception)
+        'PURPOSE: a record, or a whole type, that could not be read for review goes to the Exception Log
+        Form1.ExceptionLogTextBox.Text = Form1.ExceptionLogTextBox.Text & RecordType & " " & simPRO_ID & " could not be loaded for review. Exception: " & ex.Message & vbNewLine
+        Form1.ExceptionCounter += 1
+        Form1.ExceptionCountLabel.Text = Form1.ExceptionCounter.ToString
+    End Sub
+
 
 #End Region
 
@@ -132,7 +139,7 @@ Module Module_DataTable
 
             Next
         Catch ex As Exception
-
+            LogLoadException(RecordType, "", ex)
         End Try
 
     End Sub
@@ -164,7 +171,7 @@ Module Module_DataTable
             Next
 
         Catch ex As Exception
-
+            LogLoadException(RecordType_Supplier, "", ex)
         End Try
 
     End Sub
@@ -190,38 +197,44 @@ Module Module_DataTable
 
         Try
             For Each simproClientInvoice In SimproExo.simPROCustomerInvoices.Result
-
-
-                ClientName = simproClientInvoice.AccRecContactName
-                ClientID = simproClientInvoice.AccRecContactID
-
-                simPRO_ID = simproClientInvoice.AccRecInvoiceNo
-                Type = simproClientInvoice.Type
                 Try
-                    DateIssued = simproClientInvoice.DateIssued
+
+
+                    ClientName = simproClientInvoice.AccRecContactName
+                    ClientID = simproClientInvoice.AccRecContactID
+
+                    simPRO_ID = simproClientInvoice.AccRecInvoiceNo
+                    Type = simproClientInvoice.Type
+                    Try
+                        DateIssued = simproClientInvoice.DateIssued
+                    Catch ex As Exception
+                        'date not formatted
+                        DateIssued = Nothing
+                    End Try
+
+                    TotalAmountIncTax = 0
+                    For Each simproInvoiceDepartment In simproClientInvoice.Departments
+                        DeptAmountIncTax = Simpro.StringToDouble(simproInvoiceDepartment.AmountIncTax)
+                        TotalAmountIncTax = TotalAmountIncTax + DeptAmountIncTax
+                    Next
+
+                    RecordDescription = "Client Inv# " & simPRO_ID & " - " & ClientName & " - CLI" & ClientID &
+                        " - " & DateIssued.ToShortDateString & ": " & TotalAmountIncTax.ToString("C")
+
+                    If Type = "Invoice" Then
+                        RecordType = RecordType_ClientInvoice
+                    Else
+                        RecordType = RecordType_ClientCredit
+                    End If
+
+                    AddRecord(RecordType, simPRO_ID, RecordDescription, Export, Skip)
                 Catch ex As Exception
-                    'date not formatted
+                    ' A record that can't be read is logged, and the rest still load.
+                    LogLoadException(RecordType_ClientInvoice, simPRO_ID, ex)
                 End Try
-
-                TotalAmountIncTax = 0
-                For Each simproInvoiceDepartment In simproClientInvoice.Departments
-                    DeptAmountIncTax = Simpro.StringToDouble(simproInvoiceDepartment.AmountIncTax)
-                    TotalAmountIncTax = TotalAmountIncTax + DeptAmountIncTax
-                Next
-
-                RecordDescription = "Client Inv# " & simPRO_ID & " - " & ClientName & " - CLI" & ClientID &
-                    " - " & DateIssued.ToShortDateString & ": " & TotalAmountIncTax.ToString("C")
-
-                If Type = "Invoice" Then
-                    RecordType = RecordType_ClientInvoice
-                Else
-                    RecordType = RecordType_ClientCredit
-                End If
-
-                AddRecord(RecordType, simPRO_ID, RecordDescription, Export, Skip)
             Next
         Catch ex As Exception
-
+            LogLoadException(RecordType_ClientInvoice, "", ex)
         End Try
     End Sub
 
@@ -245,31 +258,37 @@ Module Module_DataTable
 
         Try
             For Each simproCustomerPayment In SimproExo.simPROCustomerPayments.Result
-                ClientName = simproCustomerPayment.AccRecContactName
-                ClientID = simproCustomerPayment.AccRecContactID
-
-                simPRO_ID = simproCustomerPayment.AccRecPaymentNo
                 Try
-                    DateIssued = simproCustomerPayment.DateIssued
+                    ClientName = simproCustomerPayment.AccRecContactName
+                    ClientID = simproCustomerPayment.AccRecContactID
+
+                    simPRO_ID = simproCustomerPayment.AccRecPaymentNo
+                    Try
+                        DateIssued = simproCustomerPayment.DateIssued
+                    Catch ex As Exception
+                        'date not formatted
+                        DateIssued = Nothing
+                    End Try
+
+                    For Each simproCustomerPaymentInvoice In simproCustomerPayment.Invoices
+                        PayAmountIncTax = Simpro.StringToDouble(simproCustomerPaymentInvoice.Amount)
+                        simPROInvoiceNofromPayment = simproCustomerPaymentInvoice.InvoiceNo
+
+
+                        RecordDescription = "Client Pay# " & simPRO_ID & " -  Inv# " & simPROInvoiceNofromPayment & " - " &
+                                            ClientName & " - CLI" & ClientID & " - " & DateIssued.ToShortDateString &
+                                            ": " & PayAmountIncTax.ToString("C")
+
+                        AddRecord(RecordType, simPRO_ID, RecordDescription, Export, Skip)
+
+                    Next
                 Catch ex As Exception
-                    'date not formatted
+                    ' A record that can't be read is logged, and the rest still load.
+                    LogLoadException(RecordType, simPRO_ID, ex)
                 End Try
-
-                For Each simproCustomerPaymentInvoice In simproCustomerPayment.Invoices
-                    PayAmountIncTax = simproCustomerPaymentInvoice.Amount
-                    simPROInvoiceNofromPayment = simproCustomerPaymentInvoice.InvoiceNo
-
-
-                    RecordDescription = "Client Pay# " & simPRO_ID & " -  Inv# " & simPROInvoiceNofromPayment & " - " &
-                                        ClientName & " - CLI" & ClientID & " - " & DateIssued.ToShortDateString &
-                                        ": " & PayAmountIncTax.ToString("C")
-
-                    AddRecord(RecordType, simPRO_ID, RecordDescription, Export, Skip)
-
-                Next
             Next
         Catch ex As Exception
-
+            LogLoadException(RecordType, "", ex)
         End Try
     End Sub
 
@@ -299,57 +318,62 @@ Module Module_DataTable
 
         Try
             For Each simproSupplierInvoice In SimproExo.simPROSupplierInvoices.Result
-                SupplierName = simproSupplierInvoice.AccPayContactName
-                SupplierID = simproSupplierInvoice.AccPayContactID
-
-                simPRO_ID = simproSupplierInvoice.AccPayInvoiceNo
-                JobNo = simproSupplierInvoice.OrderNo
-                OrderNumber = simproSupplierInvoice.OrderID
-                ReceiptID = simproSupplierInvoice.AccPayReceiptID
-
-                FreightCost = simproSupplierInvoice.FreightAmountIncTax
-
-                RecType = simproSupplierInvoice.Type
                 Try
-                    DateIssued = simproSupplierInvoice.DateIssued
+                    SupplierName = simproSupplierInvoice.AccPayContactName
+                    SupplierID = simproSupplierInvoice.AccPayContactID
+
+                    simPRO_ID = simproSupplierInvoice.AccPayInvoiceNo
+                    JobNo = simproSupplierInvoice.OrderNo
+                    OrderNumber = simproSupplierInvoice.OrderID
+                    ReceiptID = simproSupplierInvoice.AccPayReceiptID
+
+                    FreightCost = Simpro.StringToDouble(simproSupplierInvoice.FreightAmountIncTax)
+
+                    RecType = simproSupplierInvoice.Type
+                    Try
+                        DateIssued = simproSupplierInvoice.DateIssued
+                    Catch ex As Exception
+                        'date not formatted
+                        DateIssued = Nothing
+                    End Try
+
+                    TotalAmountIncTax = 0
+
+                    For Each simproSupplierInvoiceDepartment In simproSupplierInvoice.Departments
+                        DeptAmountIncTax = Simpro.StringToDouble(simproSupplierInvoiceDepartment.AmountIncTax)
+
+                        TotalAmountIncTax = TotalAmountIncTax + DeptAmountIncTax
+
+                    Next
+                    TotalAmountIncTax = TotalAmountIncTax + FreightCost
+
+                    Select Case RecType
+                        Case RecordType_SupplierInvoice
+                            RecordType = RecordType_SupplierInvoice
+                            PRex = "Supp Inv# "
+                        Case RecordType_SupplierCredit
+                            RecordType = RecordType_SupplierCredit
+                            PRex = "Supp CrNote# "
+                        Case RecordType_ContractorInvoice
+                            RecordType = RecordType_ContractorInvoice
+                            PRex = "Contr Inv# "
+                        Case Else
+                            RecordType = RecordType_Unknown
+                            PRex = ""
+                    End Select
+
+                    RecordDescription = PRex & simPRO_ID & " - " & SupplierName & " - ID:" & SupplierID & " - Ord No:" &
+                                         JobNo & " - " & DateIssued.ToShortDateString & ": " & TotalAmountIncTax.ToString("C")
+
+                    AddRecord(RecordType, ReceiptID, RecordDescription, Export, Skip)
                 Catch ex As Exception
-                    'date not formatted
+                    ' A record that can't be read is logged, and the rest still load.
+                    LogLoadException(RecordType_SupplierInvoice, simPRO_ID, ex)
                 End Try
-
-                TotalAmountIncTax = 0
-
-                For Each simproSupplierInvoiceDepartment In simproSupplierInvoice.Departments
-                    DeptAmountIncTax = simproSupplierInvoiceDepartment.AmountIncTax
-
-                    TotalAmountIncTax = TotalAmountIncTax + DeptAmountIncTax
-
-                Next
-                TotalAmountIncTax = TotalAmountIncTax + FreightCost
-
-                Select Case RecType
-                    Case RecordType_SupplierInvoice
-                        RecordType = RecordType_SupplierInvoice
-                        PRex = "Supp Inv# "
-                    Case RecordType_SupplierCredit
-                        RecordType = RecordType_SupplierCredit
-                        PRex = "Supp CrNote# "
-                    Case RecordType_ContractorInvoice
-                        RecordType = RecordType_ContractorInvoice
-                        PRex = "Contr Inv# "
-                    Case Else
-                        RecordType = RecordType_Unknown
-                        PRex = ""
-                End Select
-
-                RecordDescription = PRex & simPRO_ID & " - " & SupplierName & " - ID:" & SupplierID & " - Ord No:" &
-                                     JobNo & " - " & DateIssued.ToShortDateString & ": " & TotalAmountIncTax.ToString("C")
-
-                AddRecord(RecordType, ReceiptID, RecordDescription, Export, Skip)
-
             Next
 
         Catch ex As Exception
-
+            LogLoadException(RecordType_SupplierInvoice, "", ex)
         End Try
 
     End Sub

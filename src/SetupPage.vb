@@ -122,6 +122,13 @@ Module SetupPage
 
         If Save_EXO_Connection = True Then
 
+            ' A branch number that is not a whole number saves nothing and says so.
+            Dim BranchNo As Integer
+            If Not Integer.TryParse(Form1.EXOBranchNoTextBox.Text, BranchNo) Then
+                MessageBox.Show("The EXO Branch No must be a whole number.", Form1.ApplicationTitle & "- Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return
+            End If
+
             ' Save EXO Connection
             IniFile.WriteString(IniSection, "EXOSQLServer", Form1.SQLServerTextBox.Text)
             Form1.EXOSQLServer = Form1.SQLServerTextBox.Text
@@ -142,9 +149,8 @@ Module SetupPage
                 Form1.EXOSQLPassword = Form1.SQLPasswordTextBox.Text
             End If
 
-            ' CInt throws for non-numeric text, and the keys written above stay written.
-            IniFile.WriteInteger(IniSection, "EXOBranchNo", CInt(Form1.EXOBranchNoTextBox.Text))
-            Form1.EXOBranchNo = CInt(Form1.EXOBranchNoTextBox.Text)
+            IniFile.WriteInteger(IniSection, "EXOBranchNo", BranchNo)
+            Form1.EXOBranchNo = BranchNo
 
         End If
 

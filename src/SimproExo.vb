@@ -231,8 +231,8 @@ Module SimproExo
 
     ''' <summary>
     ''' Creates one stock item per loaded cost centre. All items share a batch number one above the
-    ''' stored last batch, which is how GetDepartmentList lists what this run added. Requires
-    ''' Load_Departments to have filled simPROCostCentres.
+    ''' stored last batch, which is how GetDepartmentList lists what this run added. Creates none
+    ''' until a Load_Departments has filled simPROCostCentres.
     ''' </summary>
     Public Function Process_Departments(ByVal SelectedCompanyNo As Integer)
         Dim iCount As Integer = 0
@@ -240,7 +240,7 @@ Module SimproExo
 
         Dim sStockCode As String
 
-        If simPROCostCentres.Result Is Nothing = False Then
+        If simPROCostCentres IsNot Nothing AndAlso simPROCostCentres.Result Is Nothing = False Then
             For Each D In simPROCostCentres.Result
                 Dim sDepartment As String = Trim(D.cost_centre_name)
                 Dim sIncomeAccount As String = D.income_account
@@ -566,12 +566,12 @@ Module SimproExo
             sAccRecPaymentNo = C.AccRecPaymentNo
             sAccountNo = C.AccountNo
 
-            ' dtDateIssued has no initializer, and VB keeps loop-body locals between passes. A
-            ' failed conversion therefore leaves the previous payment's date in place, or the Date
-            ' default on the first pass.
+            ' dtDateIssued has no initializer, and VB keeps loop-body locals between passes, so a
+            ' failed conversion sets the empty Date rather than keep the previous payment's date.
             Try
                 dtDateIssued = C.DateIssued
             Catch ex As Exception
+                dtDateIssued = Nothing
             End Try
 
             sPaymentMethod = C.PaymentMethod
@@ -600,7 +600,7 @@ Module SimproExo
                     'Get Total Amount of Allocations
 
                     For Each drInvoice In C.Invoices
-                        iAmountDue = drInvoice.Amount
+                        iAmountDue = StringToDouble(drInvoice.Amount)
                         AllocationAmount += iAmountDue
                     Next
 
@@ -613,7 +613,7 @@ Module SimproExo
                     'Allocate it
 
                     For Each drInvoice In C.Invoices
-                        iAmountDue = drInvoice.Amount
+                        iAmountDue = StringToDouble(drInvoice.Amount)
                         sInvoiceNo = drInvoice.InvoiceNo
                         sJobNo = drInvoice.JobNo
                         iInvoiceSeqno = GetDrInvoiceSeqno(Form1.EXOSQLConnectionString, sInvoiceNo.TrimStart(StringsToTrim))
@@ -748,6 +748,7 @@ Module SimproExo
             Try
                 dtDateIssued = I.DateIssued
             Catch ex As Exception
+                dtDateIssued = Nothing
             End Try
 
             dtDueDate = I.DateDue
@@ -776,17 +777,16 @@ Module SimproExo
 
             Dim dAmountOnInvoice As Double = 0
 
-            ' The zero check runs only for records that passed validation. Amounts are added here
-            ' through VB's implicit string conversion, which follows the current culture; the
-            ' posting loop uses StringToDouble instead. Lines of 100.00 and -100.00 total 0 and
-            ' are rejected.
+            ' The zero check runs only for records that passed validation. Amounts are read with
+            ' StringToDouble, as in the posting loop. Lines of 100.00 and -100.00 total 0 and are
+            ' rejected.
             If sResult = "" And bExport = True And bSkip = False Then
 
                 'Check that the Invoice has a Non-Zero Value
                 For Each D In I.Departments
                     sDepartmentAmountIncTax = D.AmountIncTax
 
-                    dAmountOnInvoice += sDepartmentAmountIncTax
+                    dAmountOnInvoice += StringToDouble(sDepartmentAmountIncTax)
 
                 Next
 
@@ -995,6 +995,7 @@ Module SimproExo
             Try
                 dtDateIssued = S.DateIssued
             Catch ex As Exception
+                dtDateIssued = Nothing
             End Try
 
             sPaymentTerms = S.PaymentTerm
@@ -1004,10 +1005,10 @@ Module SimproExo
             sSimPROType = S.Type
             sAccPayContactID = S.AccPayContactID
             sSimPROCategory = S.Category
-            dFreightAmountExTax = S.FreightAmountExTax
-            dFreightAmountIncTax = S.FreightAmountIncTax
-            sRestockingAmountExTax = S.RestockingFeeAmountExTax
-            sRestockingAmountIncTax = S.RestockingFeeAmountIncTax
+            dFreightAmountExTax = StringToDouble(S.FreightAmountExTax)
+            dFreightAmountIncTax = StringToDouble(S.FreightAmountIncTax)
+            sRestockingAmountExTax = StringToDouble(S.RestockingFeeAmountExTax)
+            sRestockingAmountIncTax = StringToDouble(S.RestockingFeeAmountIncTax)
             sNotes = S.Notes
             sCurrency = S.Currency
             dExchangeRate = S.ExchangeRate
@@ -1052,8 +1053,8 @@ Module SimproExo
 
                 'Check the tax on each line and total the Invoice
                 For Each D In S.Departments
-                    sAmountExTax = D.AmountExTax
-                    sAmountIncTax = D.AmountIncTax
+                    sAmountExTax = StringToDouble(D.AmountExTax)
+                    sAmountIncTax = StringToDouble(D.AmountIncTax)
                     dAmountIncTax += sAmountIncTax
                     sDescription = D.Description
 
@@ -1104,8 +1105,8 @@ Module SimproExo
 
             RestockValid = ValidateStockItem(Form1.EXOSQLConnectionString, sRestockStockCode)
 
-            ' CDbl throws on an empty or non-numeric restock string, and that exception propagates
-            ' out of this method.
+            ' The restock amounts were read with StringToDouble, so CDbl reads them back in the
+            ' same culture, and an empty amount is 0.
             If sResult = "" And bExport = True And bSkip = False And RestockValid = False And CDbl(sRestockingAmountExTax) > 0 And CDbl(sRestockingAmountIncTax) > 0 Then
                 sResult = "Creditor Transaction has Restock Fee. No Restock Fee Stock Code was found: " & sRestockStockCode
             End If
@@ -1125,8 +1126,8 @@ Module SimproExo
 
                     ' Rounding lines are part of Departments, so they count in both totals.
                     For Each D In S.Departments
-                        sAmountExTax = D.AmountExTax
-                        sAmountIncTax = D.AmountIncTax
+                        sAmountExTax = StringToDouble(D.AmountExTax)
+                        sAmountIncTax = StringToDouble(D.AmountIncTax)
                         dAmountExTax += sAmountExTax
                         dAmountIncTax += sAmountIncTax
                     Next
@@ -1175,8 +1176,8 @@ Module SimproExo
                         End Try
 
                         sJobNo = D.JobNo
-                        sAmountExTax = D.AmountExTax
-                        sAmountIncTax = D.AmountIncTax
+                        sAmountExTax = StringToDouble(D.AmountExTax)
+                        sAmountIncTax = StringToDouble(D.AmountIncTax)
 
                         ' ROUNDING lines, in any letter case, get no GL line. Their amount is
                         ' carried on the header instead.
@@ -1221,9 +1222,9 @@ Module SimproExo
                     If RestockValid = True And CDbl(sRestockingAmountExTax) > 0 And CDbl(sRestockingAmountIncTax) > 0 Then
                         iTaxSeqno = GetCreditorTaxRateFromAmounts(Form1.EXOSQLConnectionString, CDbl(sRestockingAmountExTax), CDbl(sRestockingAmountIncTax), sResult)
 
-                        ' Only a Supplier Invoice negates the fee, so it posts as a deduction. On
-                        ' a Supplier Credit or a Contractor Invoice the fee line keeps its sign.
-                        If supplierTypes = "Supplier Invoice" Then
+                        ' The header deducts the fee, so its line is negated, except on a
+                        ' Supplier Credit, whose header is negated as a whole.
+                        If supplierTypes <> "Supplier Credit" Then
                             sRestockingAmountExTax = -1 * CDbl(sRestockingAmountExTax)
                         End If
 
@@ -1574,7 +1575,8 @@ Module SimproExo
     ''' <summary>
     ''' Sends one EXO debtor to simPRO as a new customer. It then stores the returned id as "CLI" +
     ''' id in X_SIMPRO_ID and ALPHACODE, the same code Post_Clients and the debtor lookups use.
-    ''' Notes are always sent empty, and a failed read sends empty fields.
+    ''' Notes are always sent empty. A failed read or a refused insert returns an empty string and
+    ''' links nothing.
     ''' </summary>
     Public Function UploadEXODebtor(ByVal SQLConnectionString As String, ByVal CompanyNo As Integer, ByVal DrAccNo As Integer) As String
         Dim sClientName As String = ""
@@ -1632,12 +1634,13 @@ Module SimproExo
             dw.Close()
 
         Catch ex As Exception
-
+            con.Close()
+            Return ""
         End Try
 
         con.Close()
 
-        Dim JSONCMD As String = """CompanyName"":""" & sClientName & """,""MailAddress"":""" & sMailAddress & """,""MailSuburb"":""" & sMailSuburb & """,""MailState"":""" & sMailState & """,""MailPostcode"":""" & sMailPostcode & """,""HomeAddress"":""" & sHomeAddress & """,""HomeSuburb"":""" & sHomeSuburb & """,""HomeState"":""" & sHomeState & """,""Phone1"":""" & sPhone1 & """,""Fax"":""" & sFax & """,""Email"":""" & sEmail & """,""Notes"":""" & sNotes & """,""TaxNumber"":""" & sTaxNumber & """,""Export"":""1"""
+        Dim JSONCMD As String = """CompanyName"":""" & JSONText(sClientName) & """,""MailAddress"":""" & JSONText(sMailAddress) & """,""MailSuburb"":""" & JSONText(sMailSuburb) & """,""MailState"":""" & JSONText(sMailState) & """,""MailPostcode"":""" & JSONText(sMailPostcode) & """,""HomeAddress"":""" & JSONText(sHomeAddress) & """,""HomeSuburb"":""" & JSONText(sHomeSuburb) & """,""HomeState"":""" & JSONText(sHomeState) & """,""Phone1"":""" & JSONText(sPhone1) & """,""Fax"":""" & JSONText(sFax) & """,""Email"":""" & JSONText(sEmail) & """,""Notes"":""" & JSONText(sNotes) & """,""TaxNumber"":""" & JSONText(sTaxNumber) & """,""Export"":""1"""
 
         JSONString = "{""id"":0,""method"":""CustomerInsert"",""params"":[" & CompanyNo.ToString & ",{" & JSONCMD & "}]}"
 
@@ -1652,12 +1655,22 @@ Module SimproExo
         End If
 
         'GET THE CLIENT ID
+        If PostResults Is Nothing Then Return ""
         sSimPROID = PostResults.Result
 
         Dim SimPROID As String = SetDebtorSimPROID(SQLConnectionString, DrAccNo, "CLI" & sSimPROID)
 
         Return SimPROID
 
+    End Function
+
+    ''' <summary>
+    ''' Text to stand between the quotes of a JSON string, with quotes, backslashes and line breaks
+    ''' escaped.
+    ''' </summary>
+    Private Function JSONText(ByVal Text As String) As String
+        Dim Quoted As String = New JavaScriptSerializer().Serialize(Text)
+        Return Quoted.Substring(1, Quoted.Length - 2)
     End Function
 
     ''' <summary>
@@ -1767,12 +1780,13 @@ Module SimproExo
             dw.Close()
 
         Catch ex As Exception
-
+            con.Close()
+            Return ""
         End Try
 
         con.Close()
 
-        Dim JSONCMD As String = """SupplierName"":""" & sSupplierName & """,""MailAddress"":""" & sMailAddress & """,""MailSuburb"":""" & sMailSuburb & """,""MailState"":""" & sMailState & """,""MailPostcode"":""" & sMailPostcode & """,""HomeAddress"":""" & sHomeAddress & """,""HomeSuburb"":""" & sHomeSuburb & """,""HomeState"":""" & sHomeState & """,""Phone1"":""" & sPhone1 & """,""Fax"":""" & sFax & """,""Email"":""" & sEmail & """,""Notes"":""" & sNotes & """,""TaxNumber"":""" & sTaxNumber & """,""AccountName"":""" & sAccountName & """,""BSB"":""" & sBSB & """,""AccountNo"":""" & sAccNo & """,""Export"":""1"""
+        Dim JSONCMD As String = """SupplierName"":""" & JSONText(sSupplierName) & """,""MailAddress"":""" & JSONText(sMailAddress) & """,""MailSuburb"":""" & JSONText(sMailSuburb) & """,""MailState"":""" & JSONText(sMailState) & """,""MailPostcode"":""" & JSONText(sMailPostcode) & """,""HomeAddress"":""" & JSONText(sHomeAddress) & """,""HomeSuburb"":""" & JSONText(sHomeSuburb) & """,""HomeState"":""" & JSONText(sHomeState) & """,""Phone1"":""" & JSONText(sPhone1) & """,""Fax"":""" & JSONText(sFax) & """,""Email"":""" & JSONText(sEmail) & """,""Notes"":""" & JSONText(sNotes) & """,""TaxNumber"":""" & JSONText(sTaxNumber) & """,""AccountName"":""" & JSONText(sAccountName) & """,""BSB"":""" & JSONText(sBSB) & """,""AccountNo"":""" & JSONText(sAccNo) & """,""Export"":""1"""
 
         JSONString = "{""id"":0,""method"":""SupplierInsert"",""params"":[" & CompanyNo.ToString & ",{" & JSONCMD & "}]}"
 
@@ -1787,6 +1801,7 @@ Module SimproExo
         End If
 
         'GET THE SUPPLIER ID
+        If PostResults Is Nothing Then Return ""
         sSimPROID = PostResults.Result
 
         Dim SimPROID As String = SetCreditorSimPROID(SQLConnectionString, CrAccNo, "SUP" & sSimPROID)

@@ -45,6 +45,16 @@ Public Class ExoSetupTests
         Assert.Equal("Stand-in Plumbing Pty Ltd", Form.MYOBEXOCompanyNameLabel.Text)
         Assert.Equal("EXO database:" & EXOServer & "\EXO br:1.  simPRO Company ID:2", Form.DatabaseLabel.Text)
         Assert.True(Form.PostToEXOButton.Enabled)
+
+        ' Below the minimum interface or EXO version, posting is off until the additions are in.
+        EXOValue("update X_SYREDEX_CONTROL set Version_No = 2000")
+        AnsweringMessageBoxes("Cancel", Sub() Form.CompanyComboBox.SelectedIndex = 0)
+        Assert.False(Form.PostToEXOButton.Enabled)
+        AnsweringMessageBoxes("OK", Sub() Form.CompanyComboBox.SelectedIndex = 1)
+        Assert.True(Form.PostToEXOButton.Enabled)
+        EXOValue("update GENERAL_INFO set SOFTWARE_VERSION = 7000")
+        Assert.StartsWith("Minimum EXO Database version is 7400.", AnsweringMessageBoxes("OK", Sub() Form.CompanyComboBox.SelectedIndex = 0).Single())
+        Assert.False(Form.PostToEXOButton.Enabled)
     End Sub
 End Class
 
@@ -120,7 +130,8 @@ Public Class ExoPostTests
         Assert.Equal("-35|-3.5|-38.5", EXOValue("select concat_ws('|', SUBTOTAL, TAXTOTAL, AMOUNT) from CR_TRANS where X_SIMPRO_ID = '8002'"))
         Assert.Equal("-40,5", EXOValue("select group_concat(UNITPRICE order by SEQNO) from CR_INVLINES where INVNO = 'CP-CR7'"))
         Assert.Equal("200,-5", EXOValue("select group_concat(UNITPRICE order by SEQNO) from CR_INVLINES where INVNO = 'CP-1003'"))
-        Assert.Equal("1|5100|20|550", EXOValue("select concat_ws('|', L.BRANCHNO, L.GLCODE, L.GLSUBCODE, T.AMOUNT) from CR_TRANS T join CR_INVLINES L on L.HDR_SEQNO = T.SEQNO where T.X_SIMPRO_ID = '8003'"))
+        Assert.Equal("1|5100|20|495|544.5", EXOValue("select concat_ws('|', L.BRANCHNO, L.GLCODE, L.GLSUBCODE, T.SUBTOTAL, T.AMOUNT) from CR_TRANS T join CR_INVLINES L on L.HDR_SEQNO = T.SEQNO where T.X_SIMPRO_ID = '8003' order by L.SEQNO"))
+        Assert.Equal("500,-5", EXOValue("select group_concat(UNITPRICE order by SEQNO) from CR_INVLINES where INVNO = 'SPK-55'"))
 
         ' The refused, with the reason each is refused; they stay to be exported, the rest are flagged.
         Assert.Equal(5, Form.ExceptionCounter)
@@ -136,6 +147,27 @@ Public Class ExoPostTests
         ' A clicked count jumps to the log.
         Handle(Form, "ExceptionCountLabel_Click")
         Assert.Same(Form.TabPageExceptionLog, Form.TabControl1.SelectedTab)
+    End Sub
+
+    <Fact>
+    Public Sub PostingInADecimalCommaCultureWritesTheSameAmounts()
+        FreshStandIns()
+        Dim Form = StartProgram()
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Handle(Form, "LoadButton_Click")
+            PostToEXO(Form)
+            Form.CompanyComboBox.SelectedIndex = 1
+            Handle(Form, "LoadButton_Click")
+            PostToEXO(Form)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+        Assert.Equal("300.5|30.05|330.55|330.55", EXOValue("select concat_ws('|', SUBTOTAL, TAXTOTAL, AMOUNT, ALLOCATEDBAL) from DR_TRANS where X_SIMPRO_ID = '6001'"))
+        Assert.Equal("-330.55|-330.55", EXOValue("select concat_ws('|', AMOUNT, ALLOCATEDBAL) from DR_TRANS where X_SIMPRO_ID = '7101'"))
+        Assert.Equal("4|2|-1100|-1000|1100", EXOValue("select concat_ws('|', TRANSTYPE, PAYTYPE, AMOUNT, ALLOCATEDBAL, GLCODE) from DR_TRANS where X_SIMPRO_ID = '7002'"))
+        Assert.Equal("PO 3001|110|11|0.02|121.02", EXOValue("select concat_ws('|', REF1, SUBTOTAL, TAXTOTAL, MANUAL_ROUNDING, AMOUNT) from CR_TRANS where X_SIMPRO_ID = '8001'"))
     End Sub
 
     <Fact>
@@ -158,6 +190,7 @@ Public Class ExoUploadTests
     Public Sub UploadsEXODebtorsAndCreditorsTosimPROAndKeepsTheirNewIDs()
         FreshStandIns()
         Dim Form = StartProgram()
+        EXOValue("update DR_ACCS set ADDRESS1 = '1 ""Wharf"" St' where NAME = 'Harbour Cafe'")
         Form.DrWhereClauseTextBox.Text = "Name like 'Harbour%'"
         Handle(Form, "ButtonPreviewDrUpload_Click")
         Dim Preview As String = syreDex.My.MyProject.Forms.ViewXMLDialog.DataSourceTextBox.Text
@@ -178,7 +211,7 @@ Public Class ExoUploadTests
 
         ' simPRO now holds them, already flagged as exported.
         Load_Clients("AccRecContactSearch", 1, "%Harbour Cafe%")
-        Assert.Equal("105|1 Wharf St|cafe@example.com|1", String.Join("|", simPROCustomers.Result.Select(Function(C) C.AccRecContactID & "|" & C.MailAddress & "|" & C.Email & "|" & C.Export)))
+        Assert.Equal("105|1 ""Wharf"" St|cafe@example.com|1", String.Join("|", simPROCustomers.Result.Select(Function(C) C.AccRecContactID & "|" & C.MailAddress & "|" & C.Email & "|" & C.Export)))
         Load_Suppliers("AccPayContactSearch", 1, "%Coastal%")
         Assert.Equal({"201", "204"}, simPROSuppliers.Result.Select(Function(S) S.AccPayContactID).ToArray())
     End Sub
@@ -214,5 +247,12 @@ Public Class ExoDebugTabTests
         Form.DebugCrAccNoTextBox.Text = "1"
         Handle(Form, "DebugUploadSupButton_Click")
         Assert.Equal("SUP204", Form.DebugSupIDLabel.Text)
+
+        ' With simPRO not answering, nothing is linked.
+        simPROServer = "http://127.0.0.1:9"
+        Form.DebugDrAccNoTextBox.Text = "1"
+        Handle(Form, "DebugUploadDrButton_Click")
+        Assert.Equal("", Form.DebugDrIDLabel.Text)
+        Assert.Equal(DBNull.Value, EXOValue("select X_SIMPRO_ID from DR_ACCS where ACCNO = 1"))
     End Sub
 End Class

@@ -1,6 +1,9 @@
 Imports syreDex
 
 Public Class StartupTests
+    Private Const CompanyZeroEXO As String = "[EXOConnection-0]" & vbLf & "EXOSQLServer=" & EXOServer & vbLf & "EXOSQLDatabaseName=EXO" & vbLf &
+                                             "EXOSQLUserName=exo" & vbLf & "EXOSQLPassword=ZXhv" & vbLf
+
     <Fact>
     Public Sub StartsWithTheCompanyListAndEXOVersions()
         FreshStandIns()
@@ -19,12 +22,25 @@ Public Class StartupTests
     <Fact>
     Public Sub WithNosimPROAnsweringTheCompanyListIsEmptyAndLoadIsOff()
         FreshStandIns()
-        Dim Form = StartProgram("[EXOConnection-0]" & vbLf & "EXOSQLServer=" & EXOServer & vbLf & "EXOSQLDatabaseName=EXO" & vbLf &
-                                "EXOSQLUserName=exo" & vbLf & "EXOSQLPassword=ZXhv" & vbLf & "[simPROConnection]" & vbLf & "DebugMode=True" & vbLf,
-                                "http://127.0.0.1:9")
+        Dim Form = StartProgram(CompanyZeroEXO & "[simPROConnection]" & vbLf & "DebugMode=True" & vbLf, "http://127.0.0.1:9")
         Assert.Equal(0, Form.CompanyComboBox.Items.Count)
         Assert.False(Form.LoadButton.Enabled Or Form.SearchButton.Enabled Or Form.PostToEXOButton.Enabled)
         Assert.True(Form.TabControl1.TabPages.Contains(Form.TabPageDebug))
+    End Sub
+
+    <Fact>
+    Public Sub AnAutoRunWithPostToEXOOffLoadsAndCloses()
+        ' syreDex.exe 0 auto, with no company to post for: a post would stop at the registration check.
+        FreshStandIns()
+        WriteIni(CompanyZeroEXO, "http://127.0.0.1:9")
+        Dim Exe As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "syreDex.exe")
+        IO.File.Copy(IniFileName, IO.Path.ChangeExtension(Exe, ".ini"), True)
+        Using Program = System.Diagnostics.Process.Start(New ProcessStartInfo("mono", """" & Exe & """ 0 auto") With {.UseShellExecute = False})
+            Dim Closed As Boolean = Program.WaitForExit(30000)
+            If Not Closed Then Program.Kill()
+            Assert.True(Closed)
+            Assert.Equal(0, Program.ExitCode)
+        End Using
     End Sub
 End Class
 

@@ -54,6 +54,12 @@ Public Class SimproConnectionTests
         Form.CompanySetupComboBox.SelectedIndex = 1
         Assert.Equal("2", Form.CompanyIDSetupLabel.Text)
         Assert.Equal("1", Form.EXOBranchNoTextBox.Text)
+
+        ' A branch number that is not a whole number saves nothing.
+        Form.SQLServerTextBox.Text = "elsewhere"
+        Form.EXOBranchNoTextBox.Text = "one"
+        Assert.Equal({"The EXO Branch No must be a whole number."}, AnsweringMessageBoxes("OK", Sub() Handle(Form, "SaveSetupButton_Click")))
+        Assert.Equal(EXOServer, New IniFile(IniFileName).GetString("EXOConnection-2", "EXOSQLServer", ""))
     End Sub
 End Class
 
@@ -74,6 +80,21 @@ Public Class SimproLoadTests
         Assert.Equal(2, Rows.LongCount(Function(R) R = "Client Payment|7002"))
         Assert.Contains("Supplier Credit|8002", Rows)
         Assert.Contains("Contractor Invoice|8003", Rows)
+
+        ' A record that can't be read, or a type that was never loaded, goes to the Exception Log;
+        ' the other records still load.
+        simPROCustomers = Nothing
+        simPROCustomerInvoices.Result(0).Departments = Nothing
+        simPROCustomerPayments.Result(0).Invoices(0).Amount = "n/a"
+        simPROSupplierInvoices.Result(0).Departments = Nothing
+        Clear_simPRO_Table()
+        LoadToReviewList_Clients()
+        LoadToReviewList_ClientInvoices()
+        LoadToReviewList_ClientPayments()
+        LoadToReviewList_SupplierInvoices()
+        Assert.Equal(12, ReviewRows().Count)
+        Assert.Equal(4, Form.ExceptionCounter)
+        Assert.Contains("Client Invoice 5001 could not be loaded for review.", Form.ExceptionLogTextBox.Text)
 
         ' With an export type switched off on the Setup page, Load leaves it out.
         Form.ClientsCheckBox.Checked = False
