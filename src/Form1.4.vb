@@ -230,8 +230,7 @@ Partial Public Class Form1
         End If
 
         If IsSQLConnectionOK(SQLServerTextBox.Text, SQLDatabaseTextBox.Text, SQLUsernameTextBox.Text, SQLPassword) Then
-            ' Throughout this form, image 2 marks success and image 1 marks failure.
-            SQLConnectionPictureBox.Image = ImageList1.Images(2)
+            SQLConnectionPictureBox.Image = ImageList1.Images(acsImageTick)
             UpdateInterfaceDBVerButton.Enabled = True
 
             'Changed in v1.2.2' - Add simPRO Database Interface version number retrieval
@@ -247,7 +246,7 @@ Partial Public Class Form1
             simPROInterfaceVersion = GetsyreDexVersion(TestEXOSQLConnectionString)
             simPROIfDBVerLabel.Text = simPROInterfaceVersion.ToString
         Else
-            SQLConnectionPictureBox.Image = ImageList1.Images(1)
+            SQLConnectionPictureBox.Image = ImageList1.Images(acsImageCross)
             UpdateInterfaceDBVerButton.Enabled = False
             EXODBVerLabel.Text = "- - - -"
             simPROIfDBVerLabel.Text = "- - - -"
@@ -257,9 +256,9 @@ Partial Public Class Form1
     End Sub
     Private Sub InternetTestButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InternetTestButton.Click
         If IsInternetConnectionAvailable(InternetConnectivityTestURL) Then
-            InternetConnectivityPictureBox.Image = ImageList1.Images(2)
+            InternetConnectivityPictureBox.Image = ImageList1.Images(acsImageTick)
         Else
-            InternetConnectivityPictureBox.Image = ImageList1.Images(1)
+            InternetConnectivityPictureBox.Image = ImageList1.Images(acsImageCross)
         End If
     End Sub
     Private Sub simPROTestConnectionButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles simPROTestConnectionButton.Click
@@ -269,10 +268,10 @@ Partial Public Class Form1
         ' In VB, comparing a String to Nothing is also true for "", so an empty reply counts as a
         ' failed connection.
         If simPROConnection = Nothing Then
-            simPROConnectivityPictureBox.Image = ImageList1.Images(1)
+            simPROConnectivityPictureBox.Image = ImageList1.Images(acsImageCross)
             ToolTip1.SetToolTip(simPROConnectivityPictureBox, "Connection to simPRO has failed")
         Else
-            simPROConnectivityPictureBox.Image = ImageList1.Images(2)
+            simPROConnectivityPictureBox.Image = ImageList1.Images(acsImageTick)
             ToolTip1.SetToolTip(simPROConnectivityPictureBox, simPROConnection)
         End If
         ToolStripStatusLabel1.Text = simPROConnection

@@ -57,9 +57,9 @@ Module SetupPage
         Form1.simPROOAuthSecretTextBox.Text = ""
 
         ' Set default Filter Settings
-        Form1.SQLConnectionPictureBox.Image = Form1.ImageList1.Images(0)
-        Form1.simPROConnectivityPictureBox.Image = Form1.ImageList1.Images(0)
-        Form1.InternetConnectivityPictureBox.Image = Form1.ImageList1.Images(0)
+        Form1.SQLConnectionPictureBox.Image = Form1.ImageList1.Images(Form1.acsImageBlank)
+        Form1.simPROConnectivityPictureBox.Image = Form1.ImageList1.Images(Form1.acsImageBlank)
+        Form1.InternetConnectivityPictureBox.Image = Form1.ImageList1.Images(Form1.acsImageBlank)
 
         Form1.ExportClients = IniFile.GetBoolean("ExportSettings", "ExportClients", False)
         Form1.ClientsCheckBox.Checked = Form1.ExportClients
