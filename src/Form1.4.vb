@@ -209,7 +209,7 @@ Partial Public Class Form1
         simPRODataGridView.Columns(4).HeaderText = "Skip Export"
         simPRODataGridView.Columns(4).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
     End Sub
-    Private Sub DatabaseLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DatabaseLabel.DoubleClick
+    Private Sub DatabaseLabel_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DatabaseLabel.DoubleClick
         Dim filename As String
         ' Swaps the last four characters of the executable path for ".ini", so
         ' C:\Tools\syreDex.exe becomes C:\Tools\syreDex.ini.

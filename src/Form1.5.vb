@@ -127,7 +127,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub ToolStripMenuViewXML_Click(sender As Object, e As EventArgs) Handles ToolStripMenuViewSource.Click
+    Private Sub ToolStripMenuViewSource_Click(sender As Object, e As EventArgs) Handles ToolStripMenuViewSource.Click
         'Show Raw simPRO JSON as Formatted
         Dim RecordType = GetRecordType(DataGridViewRightclickedRow)
         Dim SimproID = GetsimPRO_ID(DataGridViewRightclickedRow)
@@ -240,7 +240,7 @@ Partial Public Class Form1
         Return LoadedNoFlagMode
     End Function
 
-    Private Sub DepartmentLabel_DoubleClick(sender As Object, e As EventArgs) Handles DepartmentLabel.Click
+    Private Sub DepartmentLabel_Click(sender As Object, e As EventArgs) Handles DepartmentLabel.Click
         'Show last added list of Departments...
         Dim LastImportedDepartment As Integer = GetLastDepartmentNo(EXOSQLConnectionString)
         Dim Message As String = "List of simPRO Departments added to EXO as Lookup Stock Items" & vbCrLf & _

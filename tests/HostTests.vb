@@ -20,7 +20,7 @@ Public Class HostTests
     <Fact>
     Public Sub DoubleClickingTheDatabaseLabelOpensTheIniFileInNotepad()
         Dim Opened As String = OpenedLog()
-        Handle(syreDex.My.MyProject.Forms.Form1, "DatabaseLabel_Click")
+        Handle(syreDex.My.MyProject.Forms.Form1, "DatabaseLabel_DoubleClick")
         Assert.Equal("notepad.exe " & IniFileName & vbLf, WaitForLines(Opened, 1))
     End Sub
 

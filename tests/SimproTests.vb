@@ -132,7 +132,7 @@ Public Class SimproLoadTests
         Dim Form = StartProgram()
         Handle(Form, "LoadButton_Click")
         Form.DataGridViewRightclickedRow = ReviewRows().IndexOf("Supplier Credit|8002")
-        Handle(Form, "ToolStripMenuViewXML_Click")
+        Handle(Form, "ToolStripMenuViewSource_Click")
         Dim Dialog = syreDex.My.MyProject.Forms.ViewXMLDialog
         Assert.Equal(New JsonFormatter(JSON_SupplierInvoices_String).Format(), Dialog.DataSourceTextBox.Text)
         Assert.Contains("        ""AccPayInvoiceNo"": ""CP-CR7"",", Dialog.DataSourceTextBox.Text)
