@@ -61,7 +61,7 @@ Partial Public Class Form1
         Me.ExceptionLogTextBox = New System.Windows.Forms.TextBox
         Me.TabPage4 = New System.Windows.Forms.TabPage
         Me.GroupBox9 = New System.Windows.Forms.GroupBox
-        Me.InialisationTabButton = New System.Windows.Forms.Button
+        Me.InitialisationTabButton = New System.Windows.Forms.Button
         Me.GroupBox5 = New System.Windows.Forms.GroupBox
         Me.AddCompanyIDtoDeptCheckBox = New System.Windows.Forms.CheckBox
         Me.UseSimproDeptCodesCheckBox = New System.Windows.Forms.CheckBox
@@ -842,7 +842,7 @@ Partial Public Class Form1
         '
         'GroupBox9
         '
-        Me.GroupBox9.Controls.Add(Me.InialisationTabButton)
+        Me.GroupBox9.Controls.Add(Me.InitialisationTabButton)
         Me.GroupBox9.Location = New System.Drawing.Point(386, 399)
         Me.GroupBox9.Name = "GroupBox9"
         Me.GroupBox9.Size = New System.Drawing.Size(103, 69)
@@ -850,16 +850,16 @@ Partial Public Class Form1
         Me.GroupBox9.TabStop = False
         Me.GroupBox9.Text = "Initialisation"
         '
-        'InialisationTabButton
+        'InitialisationTabButton
         '
-        Me.InialisationTabButton.Location = New System.Drawing.Point(6, 20)
-        Me.InialisationTabButton.Name = "InialisationTabButton"
-        Me.InialisationTabButton.Size = New System.Drawing.Size(88, 40)
-        Me.InialisationTabButton.TabIndex = 25
-        Me.InialisationTabButton.Text = "Data Initialisation ..."
-        Me.ToolTip1.SetToolTip(Me.InialisationTabButton, "Open the Data Initialisation page. " & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "This can be used to populate either" & _
+        Me.InitialisationTabButton.Location = New System.Drawing.Point(6, 20)
+        Me.InitialisationTabButton.Name = "InitialisationTabButton"
+        Me.InitialisationTabButton.Size = New System.Drawing.Size(88, 40)
+        Me.InitialisationTabButton.TabIndex = 25
+        Me.InitialisationTabButton.Text = "Data Initialisation ..."
+        Me.ToolTip1.SetToolTip(Me.InitialisationTabButton, "Open the Data Initialisation page. " & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "This can be used to populate either" & _
                 " a simPRO database from an MYOB EXO database,  or vice-versa.")
-        Me.InialisationTabButton.UseVisualStyleBackColor = True
+        Me.InitialisationTabButton.UseVisualStyleBackColor = True
         '
         'GroupBox5
         '

@@ -433,8 +433,8 @@ Partial Public Class Form1
         'v1.2.31' - Check if new EXO dteparmetns have been created
         If NewDeptCount > 0 Then
             'v1.2.35 - Get the last departmet no
-            Dim LastDeptMo As Integer = GetLastDepartmentNo(EXOSQLConnectionString) + 1
-            SetLastDepartmentNo(EXOSQLConnectionString, LastDeptMo)  'v1.2.33'
+            Dim LastDeptNo As Integer = GetLastDepartmentNo(EXOSQLConnectionString) + 1
+            SetLastDepartmentNo(EXOSQLConnectionString, LastDeptNo)  'v1.2.33'
 
             NewUnlinkedDeptMsg = "There have been " & DeptCountLabel.Text _
             & " new simPRO departments created as Lookup Stock Items in EXO. Their GL " & "Coding may need to be reviewed."

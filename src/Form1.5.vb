@@ -431,7 +431,7 @@ Partial Public Class Form1
     End Function
 
 
-    Private Sub InialisationTabButton_Click(sender As Object, e As EventArgs) Handles InialisationTabButton.Click
+    Private Sub InitialisationTabButton_Click(sender As Object, e As EventArgs) Handles InitialisationTabButton.Click
         ' TabPages(name) returns Nothing when no tab has that name, so the hidden tab is added
         ' only once. Inserting at Count places it last.
         If TabControl1.TabPages("TabPageDataInitialisation") Is Nothing Then

@@ -159,7 +159,7 @@ Partial Class Form1
     Friend WithEvents UseSimPROGLBranchLabel As System.Windows.Forms.Label
     Friend WithEvents Label26 As System.Windows.Forms.Label
     Friend WithEvents TabPageDataInitialisation As System.Windows.Forms.TabPage
-    Friend WithEvents InialisationTabButton As System.Windows.Forms.Button
+    Friend WithEvents InitialisationTabButton As System.Windows.Forms.Button
     Friend WithEvents LoadAllButton As System.Windows.Forms.Button
     Friend WithEvents GroupBox8 As System.Windows.Forms.GroupBox
     Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox

@@ -10,7 +10,7 @@ Public Class SearchDialog
     Public Enum SearchMode
         Client = 1
         Supplier
-        [ClientInvoice] = 4
+        ClientInvoice = 4
         ClientPayment
         SupplierInvoice
     End Enum

@@ -533,7 +533,7 @@ Module SimproExo
             Dim iPeriodSeqno As Integer
 
             Dim sExceptionMessage As String
-            Dim iDrAccno As Integer
+            Dim iDrAccNo As Integer
 
             Dim drInvoice As simPROCustomerPaymentInvoice
 
@@ -682,7 +682,7 @@ Module SimproExo
             Dim sPaymentTerms As String
             Dim sPaymentTermsType As String
             Dim sOrderNo As String
-            Dim sSaleperson As String
+            Dim sSalesperson As String
             Dim iAccNo As Integer
 
             Dim supplierTypes As String
@@ -758,7 +758,7 @@ Module SimproExo
 
             sOrderNo = I.OrderNo
 
-            sSaleperson = I.Salesperson
+            sSalesperson = I.Salesperson
             sAccRecContactID = I.AccRecContactID
             sSimPROCategory = I.Category
 
@@ -1532,7 +1532,7 @@ Module SimproExo
             sResult = "Transaction date is not a valid date."
         End If
 
-        Dim cStatus As Char = GetEXOPeriodstatus(Form1.EXOSQLConnectionString, PeriodSeqno, Ledger)
+        Dim cStatus As Char = GetEXOPeriodStatus(Form1.EXOSQLConnectionString, PeriodSeqno, Ledger)
 
         ' Only status "Y" blocks here, whereas TransactionValidForExport requires status "N".
         If cStatus = "Y" Then

@@ -174,7 +174,7 @@ Public Class ExoPostTests
     Public Sub LoadAllMergesEveryContactWithoutFlaggingThenLoads()
         FreshStandIns()
         Dim Form = StartProgram()
-        Handle(Form, "InialisationTabButton_Click")
+        Handle(Form, "InitialisationTabButton_Click")
         Assert.Same(Form.TabPageDataInitialisation, Form.TabControl1.SelectedTab)
         Dim Messages = AnsweringMessageBoxes("OK", Sub() Handle(Form, "LoadAllButton_Click"))
         Assert.StartsWith("This will load or merge all simPRO Clients, Suppliers and Contractors", Messages.Single())
