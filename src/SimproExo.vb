@@ -310,7 +310,7 @@ Module SimproExo
             Dim sMaterialMarkup As String = C.MaterialMarkup
             Dim sDiscount As String = C.Discount
             Dim sOnStop As String = C.OnStop
-            Dim iCreditLimit As Double = C.CreditLimit
+            Dim dCreditLimit As Double = C.CreditLimit
             Dim sCompanyGroupID As String = C.CompanyGroupID
 
             Dim sEXOAddress1 As String = ""
@@ -513,17 +513,17 @@ Module SimproExo
             Dim sAccRecPaymentNo As String
             Dim sPaymentMethod As String
 
-            Dim iAPSeqno As Integer
-            Dim iAmountDue As Double
+            Dim iAllocNo As Integer
+            Dim dAmountDue As Double
             Dim sInvoiceNo As String
             Dim sJobNo As String
             Dim iInvoiceSeqno As Integer
             Dim iTransactionSeqno As Integer
-            Dim iBankAccount As Integer
-            Dim iProjectSeqno As Integer
-            Dim iDeptSeqno As Integer
-            Dim iCurrencySeqno As Integer = 0
-            Dim iJournalNo As Integer = 0
+            Dim iGLBranch As Integer
+            Dim iGLSubCode As Integer
+            Dim iGLCode As Integer
+            Dim iDepositStatus As Integer = 0
+            Dim iSOSeqno As Integer = 0
             Dim iPayMethod As Integer
 
             Dim AllocationAmount As Double
@@ -600,20 +600,20 @@ Module SimproExo
                     'Get Total Amount of Allocations
 
                     For Each drInvoice In C.Invoices
-                        iAmountDue = StringToDouble(drInvoice.Amount)
-                        AllocationAmount += iAmountDue
+                        dAmountDue = StringToDouble(drInvoice.Amount)
+                        AllocationAmount += dAmountDue
                     Next
 
-                    GetGLBankAccount(Form1.EXOSQLConnectionString, sAccountNo, Form1.IgnoreHyphens, Form1.UseSimPROGLBranch, iBankAccount, iDeptSeqno, iProjectSeqno)
+                    GetGLBankAccount(Form1.EXOSQLConnectionString, sAccountNo, Form1.IgnoreHyphens, Form1.UseSimPROGLBranch, iGLBranch, iGLCode, iGLSubCode)
 
                     iPayMethod = Validate_Payment_Type(Form1.EXOSQLConnectionString, sPaymentMethod)
 
-                    iTransactionSeqno = CreateDebtorPayment(Form1.EXOSQLConnectionString, iDrAccNo, dtDateIssued, iPayMethod, "", sAccRecPaymentNo, AllocationAmount * -1, iBankAccount, 0, 1, sAccRecPaymentNo, iJournalNo, iCurrencySeqno, iDeptSeqno, iProjectSeqno, CompanyNo)
+                    iTransactionSeqno = CreateDebtorPayment(Form1.EXOSQLConnectionString, iDrAccNo, dtDateIssued, iPayMethod, "", sAccRecPaymentNo, AllocationAmount * -1, iGLBranch, 0, 1, sAccRecPaymentNo, iSOSeqno, iDepositStatus, iGLCode, iGLSubCode, CompanyNo)
 
                     'Allocate it
 
                     For Each drInvoice In C.Invoices
-                        iAmountDue = StringToDouble(drInvoice.Amount)
+                        dAmountDue = StringToDouble(drInvoice.Amount)
                         sInvoiceNo = drInvoice.InvoiceNo
                         sJobNo = drInvoice.JobNo
                         iInvoiceSeqno = GetDrInvoiceSeqno(Form1.EXOSQLConnectionString, sInvoiceNo.TrimStart(StringsToTrim))
@@ -621,7 +621,7 @@ Module SimproExo
                         ' An invoice not found in EXO is skipped, but its amount is already in the
                         ' payment total, so that part stays unallocated.
                         If iInvoiceSeqno > 0 Then
-                            iAPSeqno = AllocateDrPayment(Form1.EXOSQLConnectionString, iTransactionSeqno, iInvoiceSeqno, (iAmountDue * -1), dtDateIssued)
+                            iAllocNo = AllocateDrPayment(Form1.EXOSQLConnectionString, iTransactionSeqno, iInvoiceSeqno, (dAmountDue * -1), dtDateIssued)
                         End If
                     Next
 
@@ -709,9 +709,9 @@ Module SimproExo
             Dim sDepartmentAccountNo As String
             Dim sTaxCode As String
 
-            Dim iIncomeAccountSeqno As Integer
-            Dim iIncomeDeptSeqno As Integer
-            Dim iIncomeGroupSeqno As Integer
+            Dim iIncomeGLBranch As Integer
+            Dim iIncomeGLCode As Integer
+            Dim iIncomeGLSubCode As Integer
 
             Dim sCostCentreStockCode As String
 
@@ -838,7 +838,7 @@ Module SimproExo
                         ' The tax rate is derived from the line's ex and inc amounts.
                         iTaxSeqno = GetDebtorTaxRateFromAmounts(Form1.EXOSQLConnectionString, sDepartmentAmountExTax, sDepartmentAmountIncTax, sResult)
 
-                        GetGLSalesAccount(Form1.EXOSQLConnectionString, sDepartmentAccountNo, Form1.IgnoreHyphens, Form1.UseSimPROGLBranch, iIncomeAccountSeqno, iIncomeDeptSeqno, iIncomeGroupSeqno)
+                        GetGLSalesAccount(Form1.EXOSQLConnectionString, sDepartmentAccountNo, Form1.IgnoreHyphens, Form1.UseSimPROGLBranch, iIncomeGLBranch, iIncomeGLCode, iIncomeGLSubCode)
 
                         ' The section, cut to 40 characters, becomes the line description. An
                         ' empty section falls back to the department name.
@@ -862,7 +862,7 @@ Module SimproExo
                         ' values the stock item lookup sets replace those found from the account
                         ' number.
                         If Form1.UseSimproDeptCodes = True Then
-                            GetStockItemSalesGLCodes(Form1.EXOSQLConnectionString, sCostCentreStockCode, iIncomeAccountSeqno, iIncomeDeptSeqno, iIncomeGroupSeqno)
+                            GetStockItemSalesGLCodes(Form1.EXOSQLConnectionString, sCostCentreStockCode, iIncomeGLBranch, iIncomeGLCode, iIncomeGLSubCode)
                         End If
 
                         ' Only the line's ex-tax amount is negated. Quantity and tax rate stay as
@@ -871,7 +871,7 @@ Module SimproExo
                             sDepartmentAmountExTax = -1 * sDepartmentAmountExTax
                         End If
 
-                        CreateDebtorInvoiceStockLine(Form1.EXOSQLConnectionString, iAccNo, sAccRecInvoiceNo, iHeaderSeqno, Left(sCostCentreStockCode, 23), sDepartmentName40, 1, sDepartmentAmountExTax, 0, iTaxSeqno, dtDateIssued, iIncomeDeptSeqno, iIncomeAccountSeqno, iIncomeGroupSeqno)
+                        CreateDebtorInvoiceStockLine(Form1.EXOSQLConnectionString, iAccNo, sAccRecInvoiceNo, iHeaderSeqno, Left(sCostCentreStockCode, 23), sDepartmentName40, 1, sDepartmentAmountExTax, 0, iTaxSeqno, dtDateIssued, iIncomeGLCode, iIncomeGLBranch, iIncomeGLSubCode)
 
                     Next
                 End If
@@ -970,9 +970,9 @@ Module SimproExo
 
             Dim iAccNo As Integer
 
-            Dim iExpenseAccountSeqno As Integer
-            Dim iExpenseDeptSeqno As Integer
-            Dim iExpenseGroupSeqno As Integer
+            Dim iExpenseGLBranch As Integer
+            Dim iExpenseGLCode As Integer
+            Dim iExpenseGLSubCode As Integer
             Dim sFreightStockCode As String
             Dim sRestockStockCode As String
             Dim FreightValid As Boolean
@@ -1182,7 +1182,7 @@ Module SimproExo
                         ' ROUNDING lines, in any letter case, get no GL line. Their amount is
                         ' carried on the header instead.
                         If sDescription.ToUpper <> "ROUNDING" Then
-                            GetGLExpenseAccount(Form1.EXOSQLConnectionString, sAccountNo, Form1.IgnoreHyphens, Form1.UseSimPROGLBranch, iExpenseAccountSeqno, iExpenseDeptSeqno, iExpenseGroupSeqno)
+                            GetGLExpenseAccount(Form1.EXOSQLConnectionString, sAccountNo, Form1.IgnoreHyphens, Form1.UseSimPROGLBranch, iExpenseGLBranch, iExpenseGLCode, iExpenseGLSubCode)
 
                             iTaxSeqno = GetCreditorTaxRateFromAmounts(Form1.EXOSQLConnectionString, sAmountExTax, sAmountIncTax, sResult)
 
@@ -1193,19 +1193,19 @@ Module SimproExo
                             End If
 
                             If Form1.UseSimproDeptCodes = True Then
-                                GetGLExpenseAccount(Form1.EXOSQLConnectionString, "", Form1.IgnoreHyphens, Form1.UseSimPROGLBranch, iExpenseAccountSeqno, iExpenseDeptSeqno, iExpenseGroupSeqno)
-                                GetStockItemExpenseGLCodes(Form1.EXOSQLConnectionString, sCostCentreStockCode, iExpenseAccountSeqno, iExpenseDeptSeqno, iExpenseGroupSeqno)
+                                GetGLExpenseAccount(Form1.EXOSQLConnectionString, "", Form1.IgnoreHyphens, Form1.UseSimPROGLBranch, iExpenseGLBranch, iExpenseGLCode, iExpenseGLSubCode)
+                                GetStockItemExpenseGLCodes(Form1.EXOSQLConnectionString, sCostCentreStockCode, iExpenseGLBranch, iExpenseGLCode, iExpenseGLSubCode)
                             End If
 
                             If supplierTypes = "Supplier Credit" Then
                                 sAmountExTax = -1 * sAmountExTax
                             End If
 
-                            CreateCreditorInvoiceGLLine(Form1.EXOSQLConnectionString, iAccNo, sAccPayInvoiceNo, iHeaderSeqno, iExpenseAccountSeqno, iExpenseDeptSeqno, iExpenseGroupSeqno, Left(sDescription, 40), 1, sAmountExTax, iTaxSeqno, dtDateIssued, sCostCentreStockCode)
+                            CreateCreditorInvoiceGLLine(Form1.EXOSQLConnectionString, iAccNo, sAccPayInvoiceNo, iHeaderSeqno, iExpenseGLBranch, iExpenseGLCode, iExpenseGLSubCode, Left(sDescription, 40), 1, sAmountExTax, iTaxSeqno, dtDateIssued, sCostCentreStockCode)
                         End If
                     Next
 
-                    ' iExpenseAccountSeqno holds whatever the last non-rounding department line
+                    ' iExpenseGLBranch holds whatever the last non-rounding department line
                     ' left. If this invoice has no such line, it keeps the value from the previous
                     ' invoice in the loop, because VB does not reset loop-body locals that have no
                     ' initializer; on the first invoice it is 0.
@@ -1216,7 +1216,7 @@ Module SimproExo
                             dFreightAmountExTax = -1 * dFreightAmountExTax
                         End If
 
-                        CreateCreditorInvoiceStockLine(Form1.EXOSQLConnectionString, iAccNo, sAccPayInvoiceNo, iHeaderSeqno, sFreightStockCode, sFreightStockCode, 1, dFreightAmountExTax, iTaxSeqno, dtDateIssued, iExpenseAccountSeqno)
+                        CreateCreditorInvoiceStockLine(Form1.EXOSQLConnectionString, iAccNo, sAccPayInvoiceNo, iHeaderSeqno, sFreightStockCode, sFreightStockCode, 1, dFreightAmountExTax, iTaxSeqno, dtDateIssued, iExpenseGLBranch)
                     End If
 
                     If RestockValid = True And CDbl(sRestockingAmountExTax) > 0 And CDbl(sRestockingAmountIncTax) > 0 Then
@@ -1228,7 +1228,7 @@ Module SimproExo
                             sRestockingAmountExTax = -1 * CDbl(sRestockingAmountExTax)
                         End If
 
-                        CreateCreditorInvoiceStockLine(Form1.EXOSQLConnectionString, iAccNo, sAccPayInvoiceNo, iHeaderSeqno, sRestockStockCode, sRestockStockCode, 1, CDbl(sRestockingAmountExTax), iTaxSeqno, dtDateIssued, iExpenseAccountSeqno)
+                        CreateCreditorInvoiceStockLine(Form1.EXOSQLConnectionString, iAccNo, sAccPayInvoiceNo, iHeaderSeqno, sRestockStockCode, sRestockStockCode, 1, CDbl(sRestockingAmountExTax), iTaxSeqno, dtDateIssued, iExpenseGLBranch)
                     End If
 
                 End If
@@ -1257,27 +1257,27 @@ Module SimproExo
 
     ''' <summary>
     ''' Runs the database procedure that creates a department stock item and returns its
-    ''' NewStockItem output, or 0 if anything fails, since errors are swallowed. Only the group
-    ''' numbers from the sales and expense GL lookups are passed on.
+    ''' NewStockItem output, or 0 if anything fails, since errors are swallowed. Only the GL codes
+    ''' from the sales and expense GL lookups are passed on.
     ''' </summary>
     Public Function AddNewDepartment(ByVal SQLConnectionString As String, ByVal DeptStockCode As String, ByVal simPRODepartment As String, ByVal IncomeAccount As String, ByVal ExpenseAccount As String, ByVal DepartmentID As Integer, ByVal DepartmentBatchNo As Integer) As Integer
         Dim iStockSeqno As Integer = 0
         Dim dw As OleDbDataReader
 
-        Dim ExpenseGroup As String
-        Dim IncomeGroup As String
+        Dim ExpenseGLCode As String
+        Dim IncomeGLCode As String
 
-        Dim AccountNo As Integer
-        Dim GroupNo As Integer
-        Dim DeptNo As Integer
+        Dim GLBranch As Integer
+        Dim GLCode As Integer
+        Dim GLSubCode As Integer
 
         Dim CMD As String
         Dim con As New OleDb.OleDbConnection(SQLConnectionString)
 
-        GetGLSalesAccount(Form1.EXOSQLConnectionString, IncomeAccount, Form1.IgnoreHyphens, Form1.UseSimPROGLBranch, AccountNo, GroupNo, DeptNo)
-        IncomeGroup = GroupNo
-        GetGLExpenseAccount(Form1.EXOSQLConnectionString, ExpenseAccount, Form1.IgnoreHyphens, Form1.UseSimPROGLBranch, AccountNo, GroupNo, DeptNo)
-        ExpenseGroup = GroupNo
+        GetGLSalesAccount(Form1.EXOSQLConnectionString, IncomeAccount, Form1.IgnoreHyphens, Form1.UseSimPROGLBranch, GLBranch, GLCode, GLSubCode)
+        IncomeGLCode = GLCode
+        GetGLExpenseAccount(Form1.EXOSQLConnectionString, ExpenseAccount, Form1.IgnoreHyphens, Form1.UseSimPROGLBranch, GLBranch, GLCode, GLSubCode)
+        ExpenseGLCode = GLCode
 
         Try
             con.Open()
@@ -1286,7 +1286,7 @@ Module SimproExo
             CMD = CMD & "Declare @NewStockItem as Varchar(50) " & vbNewLine
             ' OleDb binds the two ? markers by position, not by the names given below. The
             ' AddWithValue calls must stay in this order: stock code first, department second.
-            CMD = CMD & "exec ACS_CREATE_STOCK_ITEM_DEPTARTMENT ?,?," & DepartmentBatchNo.ToString & ",'" & IncomeGroup & "','" & ExpenseGroup & "','" & DepartmentID.ToString & "', @NewStockItem output " & vbNewLine
+            CMD = CMD & "exec ACS_CREATE_STOCK_ITEM_DEPTARTMENT ?,?," & DepartmentBatchNo.ToString & ",'" & IncomeGLCode & "','" & ExpenseGLCode & "','" & DepartmentID.ToString & "', @NewStockItem output " & vbNewLine
             CMD = CMD & "select @NewStockItem as NewStockItem"
 
             Dim command As New OleDbCommand(CMD, con)
