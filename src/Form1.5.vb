@@ -164,7 +164,7 @@ Partial Public Class Form1
             Case "Supplier Invoice", "Supplier Credit"
                 ReturnString = JSON_SupplierInvoices_String
 
-            Case "Contractor Invoice", "Contractor Invoice"
+            Case "Contractor Invoice"
                 ReturnString = JSON_SupplierInvoices_String
 
         End Select

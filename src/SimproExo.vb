@@ -340,8 +340,8 @@ Module SimproExo
             Convert_simPRO_Address_to_EXO(sMailAddress, sMailSuburb, sMailState, sMailPostcode, sEXOAddress1, sEXOAddress2, sEXOAddress3, sEXOAddress4, sEXOAddress5, "", NumEXOMailAddressLines, False)
             Convert_simPRO_Address_to_EXO(sAddress, sHomeSuburb, sHomeState, sHomePostcode, sEXOAddress1_2, sEXOAddress2_2, sEXOAddress3_2, sEXOAddress4_2, sEXOAddress5_2, sEXOAddress6_2, 6, True)
 
-            Dim bExport As Boolean = GetExportValue("Client", sAccRecContactID)
-            Dim bSkip As Boolean = GetSkipValue("Client", sAccRecContactID)
+            Dim bExport As Boolean = GetExportValue(RecordType_Client, sAccRecContactID)
+            Dim bSkip As Boolean = GetSkipValue(RecordType_Client, sAccRecContactID)
 
             If bExport = True And bSkip = False Then
                 Merge_Debtor(Form1.EXOSQLConnectionString, "CLI" & sAccRecContactID, sAccRecContactName, sEXOAddress1, sEXOAddress2, sEXOAddress3, sEXOAddress4, sEXOAddress5, sMailPostcode, sEXOAddress1_2, sEXOAddress2_2, sEXOAddress3_2, sEXOAddress4_2, sEXOAddress5_2, sEXOAddress6_2, sPhone1, sFax, sEmail, sNotes, sTaxRegNo, sWebsite)
@@ -363,10 +363,10 @@ Module SimproExo
     Public Sub Post_Suppliers(ByVal CompanyNo As Integer, ByVal Flag As Boolean)
 
 
-        Dim supplierTypes As String
+        Dim sRecordType As String
 
         'Field Definitions
-        Dim sFirstName As String
+        Dim sAccPayContactName As String
 
 
         Dim sMailAddress As String
@@ -386,7 +386,7 @@ Module SimproExo
         Dim sPaymentTermsType As String
         Dim sWebsite As String
         Dim sNotes As String
-        Dim sAccRecContactID As String
+        Dim sAccPayContactID As String
         Dim sTaxRegNo As String
         Dim sAccountName As String
         Dim sBSB As String
@@ -414,7 +414,7 @@ Module SimproExo
 
         For Each S In simPROSuppliers.Result
 
-            sFirstName = S.AccPayContactName
+            sAccPayContactName = S.AccPayContactName
             sMailAddress = S.MailAddress
             sMailSuburb = S.MailSuburb
             sMailState = S.MailState
@@ -432,7 +432,7 @@ Module SimproExo
             sPaymentTermsType = S.PaymentTermType
             sWebsite = S.Website
             sNotes = S.Notes
-            sAccRecContactID = S.AccPayContactID
+            sAccPayContactID = S.AccPayContactID
             sTaxRegNo = S.TaxNumber
             sAccountName = S.AccountName
             sBSB = S.BSB
@@ -450,13 +450,13 @@ Module SimproExo
             Convert_simPRO_Address_to_EXO(sAddress, sHomeSuburb, sHomeState, sHomePostcode, sEXOAddress1_2, sEXOAddress2_2, sEXOAddress3_2, sEXOAddress4_2, sEXOAddress5_2, sEXOAddress6_2, 6, True)
 
             If sType = "Supplier" Then
-                supplierTypes = "Supplier"
+                sRecordType = RecordType_Supplier
             Else
-                supplierTypes = "Contractor"
+                sRecordType = RecordType_Contractor
             End If
 
-            Dim bExport As Boolean = GetExportValue(supplierTypes, sAccRecContactID)
-            Dim bSkip As Boolean = GetSkipValue(supplierTypes, sAccRecContactID)
+            Dim bExport As Boolean = GetExportValue(sRecordType, sAccPayContactID)
+            Dim bSkip As Boolean = GetSkipValue(sRecordType, sAccPayContactID)
 
             If bExport = True And bSkip = False Then
                 Dim sCardID As String
@@ -466,14 +466,14 @@ Module SimproExo
                     sCardID = "CON"
                 End If
 
-                Merge_Creditor(Form1.EXOSQLConnectionString, sCardID & sAccRecContactID, sFirstName, sEXOAddress1_1, sEXOAddress2_1, sEXOAddress3_1, sEXOAddress4_1, sEXOAddress5_1, sMailPostcode, sEXOAddress1_2, sEXOAddress2_2, sEXOAddress3_2, sEXOAddress4_2, sEXOAddress5_2, sEXOAddress6_2, sPhone1, sFax, sEmail, sNotes, sTaxRegNo, sWebsite, 0, sBSB, sACCNO, sAccountName)
+                Merge_Creditor(Form1.EXOSQLConnectionString, sCardID & sAccPayContactID, sAccPayContactName, sEXOAddress1_1, sEXOAddress2_1, sEXOAddress3_1, sEXOAddress4_1, sEXOAddress5_1, sMailPostcode, sEXOAddress1_2, sEXOAddress2_2, sEXOAddress3_2, sEXOAddress4_2, sEXOAddress5_2, sEXOAddress6_2, sPhone1, sFax, sEmail, sNotes, sTaxRegNo, sWebsite, 0, sBSB, sACCNO, sAccountName)
 
             End If
 
             If (bExport = True Or bSkip = True) And Flag = True Then
                 ' The flag call gets the id and type as a JSON array fragment, e.g.
                 ' [42,"Contractor"].
-                Dim ContactID As String = "[" & sAccRecContactID & ",""" & sType & """]"
+                Dim ContactID As String = "[" & sAccPayContactID & ",""" & sType & """]"
 
                 Flag_Creditor(ContactID, CompanyNo)
 
@@ -580,8 +580,8 @@ Module SimproExo
             ' UploadEXODebtor write. A negative result means it was not found.
             iDrAccNo = GetEXODrAccNo(Form1.EXOSQLConnectionString, "CLI" & sAccRecContactID)
 
-            bExport = GetExportValue("Client Payment", sAccRecPaymentNo)
-            bSkip = GetSkipValue("Client Payment", sAccRecPaymentNo)
+            bExport = GetExportValue(RecordType_ClientPayment, sAccRecPaymentNo)
+            bSkip = GetSkipValue(RecordType_ClientPayment, sAccRecPaymentNo)
 
             ' The period is looked up for every record, but only exported, unskipped records are
             ' validated. All other records keep an empty message and go to the flagging branch.
@@ -685,7 +685,7 @@ Module SimproExo
             Dim sSalesperson As String
             Dim iAccNo As Integer
 
-            Dim supplierTypes As String
+            Dim sRecordType As String
             Dim sExceptionMessage As String
             Dim sSimPROCategory As String
             Dim sInvoiceType As String
@@ -740,9 +740,9 @@ Module SimproExo
             'Quote-Completed, Quote-Printed, Recurring, Recurring-Ended, or Recurring-Printed.
 
             If sInvoiceType = "Invoice" Then
-                supplierTypes = "Client Invoice"
+                sRecordType = RecordType_ClientInvoice
             Else
-                supplierTypes = "Client Credit"
+                sRecordType = RecordType_ClientCredit
             End If
 
             Try
@@ -764,8 +764,8 @@ Module SimproExo
 
             sJobNo = I.JobNo
 
-            bExport = GetExportValue(supplierTypes, sAccRecInvoiceNo)
-            bSkip = GetSkipValue(supplierTypes, sAccRecInvoiceNo)
+            bExport = GetExportValue(sRecordType, sAccRecInvoiceNo)
+            bSkip = GetSkipValue(sRecordType, sAccRecInvoiceNo)
 
             iAccNo = GetEXODrAccNo(Form1.EXOSQLConnectionString, "CLI" & sAccRecContactID)
 
@@ -813,7 +813,7 @@ Module SimproExo
                     ' inc and 100.00 ex give 10.00.
                     dTaxAmount = Math.Round(dAmountOnInvoice - dAmountExTax, 2)
 
-                    If supplierTypes = "Client Credit" Then
+                    If sRecordType = RecordType_ClientCredit Then
                         dAmountExTax = -1 * dAmountExTax
                         dTaxAmount = -1 * dTaxAmount
                     End If
@@ -867,7 +867,7 @@ Module SimproExo
 
                         ' Only the line's ex-tax amount is negated. Quantity and tax rate stay as
                         ' they are.
-                        If supplierTypes = "Client Credit" Then
+                        If sRecordType = RecordType_ClientCredit Then
                             sDepartmentAmountExTax = -1 * sDepartmentAmountExTax
                         End If
 
@@ -932,7 +932,7 @@ Module SimproExo
             Dim sPaymentTermsType As String
             Dim sOrderNo As String
 
-            Dim supplierTypes As String
+            Dim sRecordType As String
             Dim sCardType As String
 
             Dim sSimPROType As String
@@ -1019,20 +1019,20 @@ Module SimproExo
             ' uses the bare contact id.
             Select Case sSimPROType
                 Case "Supplier Invoice"
-                    supplierTypes = "Supplier Invoice"
+                    sRecordType = RecordType_SupplierInvoice
                     sCardType = "SUP"
                 Case "Supplier Credit"
-                    supplierTypes = "Supplier Credit"
+                    sRecordType = RecordType_SupplierCredit
                     sCardType = "SUP"
                 Case "Contractor Invoice"
-                    supplierTypes = "Contractor Invoice"
+                    sRecordType = RecordType_ContractorInvoice
                     sCardType = "CON"
                 Case Else
-                    supplierTypes = "Unknown"
+                    sRecordType = RecordType_Unknown
             End Select
 
-            bExport = GetExportValue(supplierTypes, sAccPayReceiptID)
-            bSkip = GetSkipValue(supplierTypes, sAccPayReceiptID)
+            bExport = GetExportValue(sRecordType, sAccPayReceiptID)
+            bSkip = GetSkipValue(sRecordType, sAccPayReceiptID)
 
             ' The SUP and CON prefixes match the account codes that Post_Suppliers writes.
             iAccNo = GetEXOCrAccNo(Form1.EXOSQLConnectionString, sCardType & sAccPayContactID)
@@ -1155,7 +1155,7 @@ Module SimproExo
                     ' A Supplier Credit negates the header ex, tax and rounding amounts, and below
                     ' that each line's ex amount and the freight. A Contractor Invoice is posted
                     ' with the same signs as a supplier invoice.
-                    If supplierTypes = "Supplier Credit" Then
+                    If sRecordType = RecordType_SupplierCredit Then
                         dAmountExTax = -1 * dAmountExTax
                         dTaxAmount = -1 * dTaxAmount
                         dRoundingAmount = -1 * dRoundingAmount
@@ -1197,7 +1197,7 @@ Module SimproExo
                                 GetStockItemExpenseGLCodes(Form1.EXOSQLConnectionString, sCostCentreStockCode, iExpenseGLBranch, iExpenseGLCode, iExpenseGLSubCode)
                             End If
 
-                            If supplierTypes = "Supplier Credit" Then
+                            If sRecordType = RecordType_SupplierCredit Then
                                 sAmountExTax = -1 * sAmountExTax
                             End If
 
@@ -1212,7 +1212,7 @@ Module SimproExo
                     If FreightValid = True And dFreightAmountExTax > 0 And dFreightAmountIncTax > 0 Then
                         iTaxSeqno = GetCreditorTaxRateFromAmounts(Form1.EXOSQLConnectionString, dFreightAmountExTax, dFreightAmountIncTax, sResult)
 
-                        If supplierTypes = "Supplier Credit" Then
+                        If sRecordType = RecordType_SupplierCredit Then
                             dFreightAmountExTax = -1 * dFreightAmountExTax
                         End If
 
@@ -1224,7 +1224,7 @@ Module SimproExo
 
                         ' The header deducts the fee, so its line is negated, except on a
                         ' Supplier Credit, whose header is negated as a whole.
-                        If supplierTypes <> "Supplier Credit" Then
+                        If sRecordType <> RecordType_SupplierCredit Then
                             sRestockingAmountExTax = -1 * CDbl(sRestockingAmountExTax)
                         End If
 
@@ -1240,7 +1240,7 @@ Module SimproExo
                 If bSkip = True Then
                     Flag_SupplierInvoice(sAccPayReceiptID.ToString, sSimPROType, CompanyNo)
                 Else
-                    sExceptionMessage = supplierTypes & " No: " & sAccPayInvoiceNo & " Supplier: " & sAccPayContactID & " " & sAccPayContactName & " Date: " & dtDateIssued.ToShortDateString & " Exception: " & sResult & vbNewLine
+                    sExceptionMessage = sRecordType & " No: " & sAccPayInvoiceNo & " Supplier: " & sAccPayContactID & " " & sAccPayContactName & " Date: " & dtDateIssued.ToShortDateString & " Exception: " & sResult & vbNewLine
 
                     Form1.ExceptionLogTextBox.Text = Form1.ExceptionLogTextBox.Text & sExceptionMessage
 
