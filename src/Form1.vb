@@ -6,7 +6,7 @@ Partial Public Class Form1
     Public EXOSQLDatabaseName As String 'SQL Database to use for the selected system/company
     Public EXOSQLUserName As String 'SQL User name to use while connecting to database
     Public EXOSQLPassword As String 'SQL Password to use while connecting to database
-    Public EXOSQLPasswordHashed As String 'The SQL Password hash string
+    Public EXOSQLPasswordBase64 As String 'The SQL Password as stored in the ini file (Base64)
     Public EXOBranchNo As Integer 'EXO Branch Number
     Public EXOSQLConnectionString As String 'EXO SQL connection string
     Public ApplicationTitle As String 'Application Window Title

@@ -31,7 +31,7 @@ Module Module_EXO
     ''' Returns 0 when the query fails, after the message box.
     ''' </summary>
     Public Function GetEXOVersion(ByVal SQLConnectionString As String) As Integer
-        Dim m_CompanyVersion As Integer
+        Dim m_EXOVersion As Integer
         Dim oCmd As OleDb.OleDbCommand
         Dim oDR As OleDb.OleDbDataReader
         Dim cn As New OleDb.OleDbConnection(SQLConnectionString)
@@ -42,14 +42,14 @@ Module Module_EXO
             oCmd = New OleDb.OleDbCommand("Select Software_Version from General_Info", cn)
             oDR = oCmd.ExecuteReader()
             While (oDR.Read())
-                m_CompanyVersion = Convert.ToInt32(oDR("Software_Version"))
+                m_EXOVersion = Convert.ToInt32(oDR("Software_Version"))
             End While
         Catch ex As Exception
             strMessage = "Error retrieving EXO Database Version" & vbCrLf & vbCrLf & "Make sure that the EXO connection details are correct."
             MessageBox.Show(strMessage, "syreDex Access Error")
         End Try
         cn.Close()
-        Return m_CompanyVersion
+        Return m_EXOVersion
     End Function
 
     ''' <summary>
@@ -955,8 +955,8 @@ Module Module_EXO
     ''' </summary>
     Public Function GetCreditorTaxRateFromAmounts(ByVal SQLConnectionString As String, ByVal AmountExTax As Double, ByVal AmountIncTax As Double, ByRef ValidationMessage As String)
         'Example return the Tax Rate Seqno for the EXO Tax Code of 10% given the Amount Ex Tax and the Amount Inc Tax
-        Dim TaxableAmount As Double
-        Dim TaxAmount As Double
+        Dim SteppedTaxPercentage As Double
+        Dim TaxAmountError As Double
         Dim TaxPercentage As Double
         Dim TaxRateSeqNo As Integer
         Dim TaxStep As Integer = 5 'Tax is charged at whole percentage steps (ie 10% or 15%). This figure enables us to define the step size.
@@ -984,17 +984,17 @@ Module Module_EXO
             ' Snaps the rate to the nearest multiple of TaxStep. With ex 100 and inc 110.40 the
             ' raw rate 10.4 rounds to 10, 10 / 5 = 2, and 2 * 5 = 10. Because the raw rate is
             ' already whole, the division never lands on a half, so this rounding has no tie.
-            TaxableAmount = Math.Round(Math.Round(TaxPercentage / TaxStep, 0) * TaxStep, 0)
+            SteppedTaxPercentage = Math.Round(Math.Round(TaxPercentage / TaxStep, 0) * TaxStep, 0)
             ' Difference between the actual tax and the tax at the snapped rate, in currency
             ' units. With ex 100 and inc 110.40 this is |110.40 - 100 - 10| = 0.40, under 1, so
             ' 10% is accepted. With inc 112 the rate 12 snaps to 10, the gap is 2.00 and -99 is
             ' returned.
-            TaxAmount = Math.Abs(AmountIncTax - AmountExTax - (AmountExTax * TaxableAmount / 100))
+            TaxAmountError = Math.Abs(AmountIncTax - AmountExTax - (AmountExTax * SteppedTaxPercentage / 100))
             ' The tolerance is a fixed 1 currency unit, not a share of the amount. Large invoices
             ' therefore have to match the rate much more closely in percentage terms than small
             ' ones.
-            If TaxAmount < 1 Then
-                TaxPercentage = TaxableAmount
+            If TaxAmountError < 1 Then
+                TaxPercentage = SteppedTaxPercentage
                 ' The lookup uses Form1.EXOSQLConnectionString, not the SQLConnectionString
                 ' parameter.
                 TaxRateSeqNo = CInt(GetTaxRateCodeFromPercentage(Form1.EXOSQLConnectionString, TaxPercentage, "C"))
@@ -1003,7 +1003,7 @@ Module Module_EXO
                 End If
             Else
                 TaxRateSeqNo = -99
-                ValidationMessage = "Creditor Transaction has an Invalid Tax Rate. Tax Amount Error:" & TaxAmount.ToString("C") & "."
+                ValidationMessage = "Creditor Transaction has an Invalid Tax Rate. Tax Amount Error:" & TaxAmountError.ToString("C") & "."
             End If
         End If
 
@@ -1019,8 +1019,8 @@ Module Module_EXO
     ''' </summary>
     Public Function GetDebtorTaxRateFromAmounts(ByVal SQLConnectionString As String, ByVal AmountExTax As Double, ByVal AmountIncTax As Double, ByRef ValidationMessage As String)
         'Example return the Tax Rate Seqno for the EXO Tax Code of 10% given the Amount Ex Tax and the Amount Inc Tax
-        Dim TaxableAmount As Double
-        Dim TaxAmount As Double
+        Dim SteppedTaxPercentage As Double
+        Dim TaxAmountError As Double
         Dim TaxPercentage As Double
         Dim TaxRateSeqNo As Integer
         Dim TaxStep As Integer = 5 'Tax is charged at whole percentage steps (ie 10% or 15%). This figure enables us to define the step size.
@@ -1039,10 +1039,10 @@ Module Module_EXO
         'otherwise apply the tax to the Amount Ex Tax to see which of the tax rates allow a match
         If (Math.Abs(Val(AmountExTax)) > 0.01 And Math.Abs(Val(AmountIncTax)) > 0.01) Then
             TaxPercentage = Math.Round(((AmountIncTax - AmountExTax) / AmountExTax) * 100, 0)
-            TaxableAmount = Math.Round(Math.Round(TaxPercentage / TaxStep, 0) * TaxStep, 0)
-            TaxAmount = Math.Abs((AmountIncTax - AmountExTax) - (AmountExTax * TaxableAmount / 100))
-            If TaxAmount < 1 Then
-                TaxPercentage = TaxableAmount
+            SteppedTaxPercentage = Math.Round(Math.Round(TaxPercentage / TaxStep, 0) * TaxStep, 0)
+            TaxAmountError = Math.Abs((AmountIncTax - AmountExTax) - (AmountExTax * SteppedTaxPercentage / 100))
+            If TaxAmountError < 1 Then
+                TaxPercentage = SteppedTaxPercentage
                 ' The lookup uses Form1.EXOSQLConnectionString, not the SQLConnectionString
                 ' parameter.
                 TaxRateSeqNo = CInt(GetTaxRateCodeFromPercentage(Form1.EXOSQLConnectionString, TaxPercentage, "D"))
@@ -1051,7 +1051,7 @@ Module Module_EXO
                 End If
             Else
                 TaxRateSeqNo = -99
-                ValidationMessage = "Debtor Transaction has an Invalid Tax Rate. Tax Amount Error:" & TaxAmount.ToString("C") & "."
+                ValidationMessage = "Debtor Transaction has an Invalid Tax Rate. Tax Amount Error:" & TaxAmountError.ToString("C") & "."
             End If
         End If
 
@@ -1081,7 +1081,7 @@ Module Module_EXO
     'A check of StockCode in EXO
     Public Function ValidateStockItem(ByVal SQLConnectionString As String, ByVal StockCode As String) As Boolean
         Dim m_StockItemFound As Boolean = False
-        Dim MSOStockCode As String = ""
+        Dim EXOStockCode As String = ""
         Dim oCmd As OleDb.OleDbCommand
         Dim oDR As OleDb.OleDbDataReader
         Dim cn As New OleDb.OleDbConnection(SQLConnectionString)
@@ -1091,11 +1091,11 @@ Module Module_EXO
         oCmd = New OleDb.OleDbCommand(strSQL, cn)
         oDR = oCmd.ExecuteReader
         While (oDR.Read)
-            MSOStockCode = CType(oDR("StockCode"), String)
+            EXOStockCode = CType(oDR("StockCode"), String)
         End While
         oDR.Close()
         cn.Close()
-        m_StockItemFound = (StockCode.ToUpper = MSOStockCode.ToUpper)
+        m_StockItemFound = (StockCode.ToUpper = EXOStockCode.ToUpper)
         Return m_StockItemFound
     End Function
 

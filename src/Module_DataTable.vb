@@ -314,7 +314,7 @@ Module Module_DataTable
 
         Dim DeptAmountIncTax As Double
         Dim TotalAmountIncTax As Double
-        Dim PRex As String
+        Dim DescriptionPrefix As String
 
         Try
             For Each simproSupplierInvoice In SimproExo.simPROSupplierInvoices.Result
@@ -350,19 +350,19 @@ Module Module_DataTable
                     Select Case RecType
                         Case RecordType_SupplierInvoice
                             RecordType = RecordType_SupplierInvoice
-                            PRex = "Supp Inv# "
+                            DescriptionPrefix = "Supp Inv# "
                         Case RecordType_SupplierCredit
                             RecordType = RecordType_SupplierCredit
-                            PRex = "Supp CrNote# "
+                            DescriptionPrefix = "Supp CrNote# "
                         Case RecordType_ContractorInvoice
                             RecordType = RecordType_ContractorInvoice
-                            PRex = "Contr Inv# "
+                            DescriptionPrefix = "Contr Inv# "
                         Case Else
                             RecordType = RecordType_Unknown
-                            PRex = ""
+                            DescriptionPrefix = ""
                     End Select
 
-                    RecordDescription = PRex & simPRO_ID & " - " & SupplierName & " - ID:" & SupplierID & " - Ord No:" &
+                    RecordDescription = DescriptionPrefix & simPRO_ID & " - " & SupplierName & " - ID:" & SupplierID & " - Ord No:" &
                                          JobNo & " - " & DateIssued.ToShortDateString & ": " & TotalAmountIncTax.ToString("C")
 
                     AddRecord(RecordType, ReceiptID, RecordDescription, Export, Skip)

@@ -22,11 +22,11 @@ Module SetupPage
         simPROOAuthKey = IniFile.GetString("simPROConnection", "OAuthKey", "YOUR_OAUTH_KEY")
         ' The stored secret is Base64 of its UTF-8 text, and decoding it gives back the typed
         ' secret.
-        simPROOAuthSecretHashed = IniFile.GetString("simPROConnection", "OAuthSecret", "")
+        simPROOAuthSecretBase64 = IniFile.GetString("simPROConnection", "OAuthSecret", "")
         Try
             ' Malformed Base64 throws here, so the secret is left empty and the user is asked to
             ' enter it again.
-            simPROOAuthSecret = Encoding.UTF8.GetString(Convert.FromBase64String(simPROOAuthSecretHashed))
+            simPROOAuthSecret = Encoding.UTF8.GetString(Convert.FromBase64String(simPROOAuthSecretBase64))
         Catch ex As Exception
             simPROOAuthSecret = ""
             ' Decoding Error
@@ -143,8 +143,8 @@ Module SetupPage
             If Form1.SQLPasswordTextBox.TextLength > 0 Then
 
                 ' Base64 of the UTF-8 bytes, so "abc" is stored as "YWJj".
-                Form1.EXOSQLPasswordHashed = Convert.ToBase64String(Encoding.UTF8.GetBytes(Form1.SQLPasswordTextBox.Text))
-                IniFile.WriteString(IniSection, "EXOSQLPassword", Form1.EXOSQLPasswordHashed)
+                Form1.EXOSQLPasswordBase64 = Convert.ToBase64String(Encoding.UTF8.GetBytes(Form1.SQLPasswordTextBox.Text))
+                IniFile.WriteString(IniSection, "EXOSQLPassword", Form1.EXOSQLPasswordBase64)
 
                 Form1.EXOSQLPassword = Form1.SQLPasswordTextBox.Text
             End If
@@ -163,8 +163,8 @@ Module SetupPage
 
         ' An empty secret box leaves the stored secret unchanged.
         If Form1.simPROOAuthSecretTextBox.TextLength > 0 Then
-            simPROOAuthSecretHashed = Convert.ToBase64String(Encoding.UTF8.GetBytes(Form1.simPROOAuthSecretTextBox.Text))
-            IniFile.WriteString("simPROConnection", "OAuthSecret", simPROOAuthSecretHashed)
+            simPROOAuthSecretBase64 = Convert.ToBase64String(Encoding.UTF8.GetBytes(Form1.simPROOAuthSecretTextBox.Text))
+            IniFile.WriteString("simPROConnection", "OAuthSecret", simPROOAuthSecretBase64)
             simPROOAuthSecret = Form1.simPROOAuthSecretTextBox.Text
         End If
 
@@ -213,7 +213,7 @@ Module SetupPage
         Form1.EXOSQLServer = IniFile.GetString(IniSection, "EXOSQLServer", "")
         Form1.EXOSQLDatabaseName = IniFile.GetString(IniSection, "EXOSQLDatabaseName", "")
         Form1.EXOSQLUserName = IniFile.GetString(IniSection, "EXOSQLUserName", "")
-        Form1.EXOSQLPasswordHashed = IniFile.GetString(IniSection, "EXOSQLPassword", "")
+        Form1.EXOSQLPasswordBase64 = IniFile.GetString(IniSection, "EXOSQLPassword", "")
 
         ' Success depends only on the database name being present, and it is decided before the
         ' password is decoded, so a decode failure doesn't change the result.
@@ -224,7 +224,7 @@ Module SetupPage
         End If
 
         Try
-            Form1.EXOSQLPassword = Encoding.UTF8.GetString(Convert.FromBase64String(Form1.EXOSQLPasswordHashed))
+            Form1.EXOSQLPassword = Encoding.UTF8.GetString(Convert.FromBase64String(Form1.EXOSQLPasswordBase64))
         Catch ex As Exception
             Form1.EXOSQLPassword = ""
             ' Decoding Error

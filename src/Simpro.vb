@@ -8,7 +8,7 @@ Module Simpro
     Public simPROServer As String
     Public simPROOAuthKey As String
     Public simPROOAuthSecret As String
-    Public simPROOAuthSecretHashed As String
+    Public simPROOAuthSecretBase64 As String
 
     Private simPROCompanies As Class_simPROCompanies
 

@@ -1262,7 +1262,7 @@ Module SimproExo
     ''' </summary>
     Public Function AddNewDepartment(ByVal SQLConnectionString As String, ByVal DeptStockCode As String, ByVal simPRODepartment As String, ByVal IncomeAccount As String, ByVal ExpenseAccount As String, ByVal DepartmentID As Integer, ByVal DepartmentBatchNo As Integer) As Integer
         Dim iStockSeqno As Integer = 0
-        Dim dw As OleDbDataReader
+        Dim reader As OleDbDataReader
 
         Dim ExpenseGLCode As String
         Dim IncomeGLCode As String
@@ -1295,13 +1295,13 @@ Module SimproExo
             command.Parameters.AddWithValue("@DeptStockCode", If(DeptStockCode, ""))
             command.Parameters.AddWithValue("@Department", If(simPRODepartment, ""))
 
-            dw = command.ExecuteReader()
+            reader = command.ExecuteReader()
 
-            While dw.Read()
-                iStockSeqno = dw("NewStockItem")
+            While reader.Read()
+                iStockSeqno = reader("NewStockItem")
             End While
 
-            dw.Close()
+            reader.Close()
 
         Catch ex As Exception
 
@@ -1317,7 +1317,7 @@ Module SimproExo
     ''' With several rows the last one read wins. 0 means no row or a failed query.
     ''' </summary>
     Public Function GetsyreDexVersion(ByVal SQLConnectionString As String) As Integer
-        Dim dw As OleDbDataReader
+        Dim reader As OleDbDataReader
 
         Dim syreDexVersion As Integer
         Dim CMD As String
@@ -1328,13 +1328,13 @@ Module SimproExo
 
             CMD = "Select Version_No from X_SYREDEX_CONTROL"
             Dim command As New OleDbCommand(CMD, con)
-            dw = command.ExecuteReader()
+            reader = command.ExecuteReader()
 
-            While dw.Read()
-                syreDexVersion = dw("Version_No")
+            While reader.Read()
+                syreDexVersion = reader("Version_No")
             End While
 
-            dw.Close()
+            reader.Close()
         Catch ex As Exception
             syreDexVersion = 0
         End Try
@@ -1348,7 +1348,7 @@ Module SimproExo
     ''' Returns 0 when there is no row or on any error, so the first batch number used is 1.
     ''' </summary>
     Public Function GetLastDepartmentNo(ByVal SQLConnectionString As String) As Integer
-        Dim dw As OleDbDataReader
+        Dim reader As OleDbDataReader
 
         Dim LAST_DEPT_NO As Integer
 
@@ -1360,13 +1360,13 @@ Module SimproExo
 
             CMD = "Select top 1 LAST_DEPT_NO from X_SYREDEX_CONTROL"
             Dim command As New OleDbCommand(CMD, con)
-            dw = command.ExecuteReader()
+            reader = command.ExecuteReader()
 
-            While dw.Read()
-                LAST_DEPT_NO = dw("LAST_DEPT_NO")
+            While reader.Read()
+                LAST_DEPT_NO = reader("LAST_DEPT_NO")
             End While
 
-            dw.Close()
+            reader.Close()
         Catch ex As Exception
             LAST_DEPT_NO = 0
 
@@ -1381,7 +1381,7 @@ Module SimproExo
     ''' back what is stored. Returns 0 if the batch fails.
     ''' </summary>
     Public Function SetLastDepartmentNo(ByVal SQLConnectionString As String, ByVal LAST_DEPT_NO As Integer) As Integer
-        Dim dw As OleDbDataReader
+        Dim reader As OleDbDataReader
 
         Dim CMD As String
         Dim con As New OleDb.OleDbConnection(SQLConnectionString)
@@ -1395,13 +1395,13 @@ Module SimproExo
 
             Dim command As New OleDbCommand(CMD, con)
 
-            dw = command.ExecuteReader()
+            reader = command.ExecuteReader()
 
-            While dw.Read()
-                LAST_DEPT_NO = dw("LAST_DEPT_NO")
+            While reader.Read()
+                LAST_DEPT_NO = reader("LAST_DEPT_NO")
             End While
 
-            dw.Close()
+            reader.Close()
         Catch ex As Exception
             LAST_DEPT_NO = 0
 
@@ -1419,7 +1419,7 @@ Module SimproExo
     ''' </summary>
     Public Function GetDepartmentList(ByVal SQLConnectionString As String, ByVal DEPT_BATCH_NO As Integer) As String
         Dim Dept As String = ""
-        Dim dw As OleDbDataReader
+        Dim reader As OleDbDataReader
 
         Dim CMD As String
         Dim con As New OleDb.OleDbConnection(SQLConnectionString)
@@ -1430,13 +1430,13 @@ Module SimproExo
 
             Dim command As New OleDbCommand(CMD, con)
 
-            dw = command.ExecuteReader()
+            reader = command.ExecuteReader()
 
-            While dw.Read()
-                Dept = Dept + dw("DEPT_LIST") + vbNewLine
+            While reader.Read()
+                Dept = Dept + reader("DEPT_LIST") + vbNewLine
             End While
 
-            dw.Close()
+            reader.Close()
         Catch ex As Exception
             Dept = ""
 
@@ -1581,7 +1581,7 @@ Module SimproExo
     Public Function UploadEXODebtor(ByVal SQLConnectionString As String, ByVal CompanyNo As Integer, ByVal DrAccNo As Integer) As String
         Dim sClientName As String = ""
 
-        Dim dw As OleDbDataReader
+        Dim reader As OleDbDataReader
         Dim JSONString As String
         Dim sNotes As String = ""
 
@@ -1609,29 +1609,29 @@ Module SimproExo
 
             Dim command As New OleDbCommand(CMD, con)
 
-            dw = command.ExecuteReader()
+            reader = command.ExecuteReader()
 
-            While dw.Read()
-                sClientName = IIf(IsDBNull(dw("NAME")), "", dw("NAME"))
-                sMailAddress = IIf(IsDBNull(dw("ADDRESS1")), "", dw("ADDRESS1"))
-                sMailSuburb = IIf(IsDBNull(dw("ADDRESS2")), "", dw("ADDRESS2"))
-                sMailState = IIf(IsDBNull(dw("ADDRESS3")), "", dw("ADDRESS3"))
-                sMailPostcode = IIf(IsDBNull(dw("POST_CODE")), "", dw("POST_CODE"))
-                sHomeAddress = IIf(IsDBNull(dw("DELADDR1")), "", dw("DELADDR1"))
-                sHomeSuburb = IIf(IsDBNull(dw("DELADDR2")), "", dw("DELADDR2"))
-                sHomeState = IIf(IsDBNull(dw("DELADDR3")), "", dw("DELADDR3"))
-                sPhone1 = IIf(IsDBNull(dw("PHONE")), "", dw("PHONE"))
-                sFax = IIf(IsDBNull(dw("Fax")), "", dw("Fax"))
-                sEmail = IIf(IsDBNull(dw("EMAIL")), "", dw("EMAIL"))
-                sWebsite = IIf(IsDBNull(dw("WEBSITE")), "", dw("WEBSITE"))
+            While reader.Read()
+                sClientName = IIf(IsDBNull(reader("NAME")), "", reader("NAME"))
+                sMailAddress = IIf(IsDBNull(reader("ADDRESS1")), "", reader("ADDRESS1"))
+                sMailSuburb = IIf(IsDBNull(reader("ADDRESS2")), "", reader("ADDRESS2"))
+                sMailState = IIf(IsDBNull(reader("ADDRESS3")), "", reader("ADDRESS3"))
+                sMailPostcode = IIf(IsDBNull(reader("POST_CODE")), "", reader("POST_CODE"))
+                sHomeAddress = IIf(IsDBNull(reader("DELADDR1")), "", reader("DELADDR1"))
+                sHomeSuburb = IIf(IsDBNull(reader("DELADDR2")), "", reader("DELADDR2"))
+                sHomeState = IIf(IsDBNull(reader("DELADDR3")), "", reader("DELADDR3"))
+                sPhone1 = IIf(IsDBNull(reader("PHONE")), "", reader("PHONE"))
+                sFax = IIf(IsDBNull(reader("Fax")), "", reader("Fax"))
+                sEmail = IIf(IsDBNull(reader("EMAIL")), "", reader("EMAIL"))
+                sWebsite = IIf(IsDBNull(reader("WEBSITE")), "", reader("WEBSITE"))
 
-                sSimPROID = IIf(IsDBNull(dw("X_SIMPRO_ID")), "", dw("X_SIMPRO_ID"))
+                sSimPROID = IIf(IsDBNull(reader("X_SIMPRO_ID")), "", reader("X_SIMPRO_ID"))
 
-                sTaxNumber = IIf(IsDBNull(dw("TAXREG")), "", dw("TAXREG"))
+                sTaxNumber = IIf(IsDBNull(reader("TAXREG")), "", reader("TAXREG"))
 
             End While
 
-            dw.Close()
+            reader.Close()
 
         Catch ex As Exception
             con.Close()
@@ -1645,13 +1645,13 @@ Module SimproExo
         JSONString = "{""id"":0,""method"":""CustomerInsert"",""params"":[" & CompanyNo.ToString & ",{" & JSONCMD & "}]}"
 
         Dim JSON_Response As String = ""
-        Dim jssRet As Boolean = simPRO_JSON_Query(JSONString, JSON_Response)
-        Dim jsISerialise As JavaScriptSerializer = Nothing
+        Dim bRet As Boolean = simPRO_JSON_Query(JSONString, JSON_Response)
+        Dim JSSerialise As JavaScriptSerializer = Nothing
         Dim PostResults As Class_simPRO_Insert_Result = Nothing
 
-        If jssRet = True Then
-            jsISerialise = New JavaScriptSerializer()
-            PostResults = jsISerialise.Deserialize(Of Class_simPRO_Insert_Result)(JSON_Response)
+        If bRet = True Then
+            JSSerialise = New JavaScriptSerializer()
+            PostResults = JSSerialise.Deserialize(Of Class_simPRO_Insert_Result)(JSON_Response)
         End If
 
         'GET THE CLIENT ID
@@ -1680,7 +1680,7 @@ Module SimproExo
     Public Function SetDebtorSimPROID(ByVal SQLConnectionString As String, ByVal DrAccNo As Integer, ByVal DebtorSimPROID As String) As String
 
         Dim sResult As String = ""
-        Dim dw As OleDbDataReader
+        Dim reader As OleDbDataReader
         Dim CMD As String
         Dim con As New OleDb.OleDbConnection(SQLConnectionString)
 
@@ -1694,13 +1694,13 @@ Module SimproExo
             Dim command As New OleDbCommand(CMD, con)
             command.Parameters.AddWithValue("@X_SIMPRO_ID", If(DebtorSimPROID, ""))
             command.Parameters.AddWithValue("@ALPHACODE", If(DebtorSimPROID, ""))
-            dw = command.ExecuteReader()
+            reader = command.ExecuteReader()
 
-            While dw.Read()
-                sResult = dw("X_SIMPRO_ID")
+            While reader.Read()
+                sResult = reader("X_SIMPRO_ID")
             End While
 
-            dw.Close()
+            reader.Close()
         Catch ex As Exception
             sResult = ""
         End Try
@@ -1718,7 +1718,7 @@ Module SimproExo
     Public Function UploadEXOSupplier(ByVal SQLConnectionString As String, ByVal CompanyNo As Integer, ByVal CrAccNo As Integer) As String
         Dim sSupplierName As String = ""
 
-        Dim dw As OleDbDataReader
+        Dim reader As OleDbDataReader
         Dim JSONString As String
         Dim sNotes As String = ""
 
@@ -1750,34 +1750,34 @@ Module SimproExo
 
             Dim command As New OleDbCommand(CMD, con)
 
-            dw = command.ExecuteReader()
+            reader = command.ExecuteReader()
 
-            While dw.Read()
-                sSupplierName = IIf(IsDBNull(dw("NAME")), "", dw("NAME"))
-                sMailAddress = IIf(IsDBNull(dw("ADDRESS1")), "", dw("ADDRESS1"))
-                sMailSuburb = IIf(IsDBNull(dw("ADDRESS2")), "", dw("ADDRESS2"))
-                sMailState = IIf(IsDBNull(dw("ADDRESS3")), "", dw("ADDRESS3"))
-                sMailPostcode = IIf(IsDBNull(dw("POST_CODE")), "", dw("POST_CODE"))
-                sHomeAddress = IIf(IsDBNull(dw("DELADDR1")), "", dw("DELADDR1"))
-                sHomeSuburb = IIf(IsDBNull(dw("DELADDR2")), "", dw("DELADDR2"))
-                sHomeState = IIf(IsDBNull(dw("DELADDR3")), "", dw("DELADDR3"))
-                sPhone1 = IIf(IsDBNull(dw("PHONE")), "", dw("PHONE"))
-                sFax = IIf(IsDBNull(dw("Fax")), "", dw("Fax"))
-                sEmail = IIf(IsDBNull(dw("EMAIL")), "", dw("EMAIL"))
-                sWebsite = IIf(IsDBNull(dw("WEBSITE")), "", dw("WEBSITE"))
+            While reader.Read()
+                sSupplierName = IIf(IsDBNull(reader("NAME")), "", reader("NAME"))
+                sMailAddress = IIf(IsDBNull(reader("ADDRESS1")), "", reader("ADDRESS1"))
+                sMailSuburb = IIf(IsDBNull(reader("ADDRESS2")), "", reader("ADDRESS2"))
+                sMailState = IIf(IsDBNull(reader("ADDRESS3")), "", reader("ADDRESS3"))
+                sMailPostcode = IIf(IsDBNull(reader("POST_CODE")), "", reader("POST_CODE"))
+                sHomeAddress = IIf(IsDBNull(reader("DELADDR1")), "", reader("DELADDR1"))
+                sHomeSuburb = IIf(IsDBNull(reader("DELADDR2")), "", reader("DELADDR2"))
+                sHomeState = IIf(IsDBNull(reader("DELADDR3")), "", reader("DELADDR3"))
+                sPhone1 = IIf(IsDBNull(reader("PHONE")), "", reader("PHONE"))
+                sFax = IIf(IsDBNull(reader("Fax")), "", reader("Fax"))
+                sEmail = IIf(IsDBNull(reader("EMAIL")), "", reader("EMAIL"))
+                sWebsite = IIf(IsDBNull(reader("WEBSITE")), "", reader("WEBSITE"))
 
-                sSimPROID = IIf(IsDBNull(dw("X_SIMPRO_ID")), "", dw("X_SIMPRO_ID"))
+                sSimPROID = IIf(IsDBNull(reader("X_SIMPRO_ID")), "", reader("X_SIMPRO_ID"))
 
-                sTaxNumber = IIf(IsDBNull(dw("TAXREG")), "", dw("TAXREG"))
+                sTaxNumber = IIf(IsDBNull(reader("TAXREG")), "", reader("TAXREG"))
 
-                sAccountName = IIf(IsDBNull(dw("BANK_ACC_NAME")), "", dw("BANK_ACC_NAME"))
-                sAccNo = IIf(IsDBNull(dw("BANK_ACCOUNT")), "", dw("BANK_ACCOUNT"))
-                sBSB = IIf(IsDBNull(dw("BSBNO")), "", dw("BSBNO"))
+                sAccountName = IIf(IsDBNull(reader("BANK_ACC_NAME")), "", reader("BANK_ACC_NAME"))
+                sAccNo = IIf(IsDBNull(reader("BANK_ACCOUNT")), "", reader("BANK_ACCOUNT"))
+                sBSB = IIf(IsDBNull(reader("BSBNO")), "", reader("BSBNO"))
 
 
             End While
 
-            dw.Close()
+            reader.Close()
 
         Catch ex As Exception
             con.Close()
@@ -1791,13 +1791,13 @@ Module SimproExo
         JSONString = "{""id"":0,""method"":""SupplierInsert"",""params"":[" & CompanyNo.ToString & ",{" & JSONCMD & "}]}"
 
         Dim JSON_Response As String = ""
-        Dim jssRet As Boolean = simPRO_JSON_Query(JSONString, JSON_Response)
-        Dim jsISerialise As JavaScriptSerializer = Nothing
+        Dim bRet As Boolean = simPRO_JSON_Query(JSONString, JSON_Response)
+        Dim JSSerialise As JavaScriptSerializer = Nothing
         Dim PostResults As Class_simPRO_Insert_Result = Nothing
 
-        If jssRet = True Then
-            jsISerialise = New JavaScriptSerializer()
-            PostResults = jsISerialise.Deserialize(Of Class_simPRO_Insert_Result)(JSON_Response)
+        If bRet = True Then
+            JSSerialise = New JavaScriptSerializer()
+            PostResults = JSSerialise.Deserialize(Of Class_simPRO_Insert_Result)(JSON_Response)
         End If
 
         'GET THE SUPPLIER ID
@@ -1816,7 +1816,7 @@ Module SimproExo
     Public Function SetCreditorSimPROID(ByVal SQLConnectionString As String, ByVal CrAccNo As Integer, ByVal CreditorSimPROID As String) As String
 
         Dim sResult As String = ""
-        Dim dw As OleDbDataReader
+        Dim reader As OleDbDataReader
         Dim CMD As String
         Dim con As New OleDb.OleDbConnection(SQLConnectionString)
 
@@ -1830,13 +1830,13 @@ Module SimproExo
             Dim command As New OleDbCommand(CMD, con)
             command.Parameters.AddWithValue("@X_SIMPRO_ID", If(CreditorSimPROID, ""))
             command.Parameters.AddWithValue("@ALPHACODE", If(CreditorSimPROID, ""))
-            dw = command.ExecuteReader()
+            reader = command.ExecuteReader()
 
-            While dw.Read()
-                sResult = dw("X_SIMPRO_ID")
+            While reader.Read()
+                sResult = reader("X_SIMPRO_ID")
             End While
 
-            dw.Close()
+            reader.Close()
         Catch ex As Exception
             sResult = ""
         End Try
