@@ -168,9 +168,7 @@ Partial Public Class Form1
                 ReturnString = JSON_SupplierInvoices_String
 
         End Select
-        Dim JSONFormat As String = New JsonFormatter(ReturnString).Format()
-
-        Return JSONFormat
+        Return New JsonFormatter(ReturnString).Format()
     End Function
 
     Function simPRO_item_to_Formatted_XML(RecordType As String, simPRO_ID As String)
@@ -224,8 +222,7 @@ Partial Public Class Form1
 
         End Select
 
-        Dim JSONFormat As String = New JsonFormatter(ReturnString).Format()
-        Return JSONFormat
+        Return New JsonFormatter(ReturnString).Format()
     End Function
 
     Private Function GetNoFlagMode() As Boolean
@@ -435,8 +432,7 @@ Partial Public Class Form1
         ' TabPages(name) returns Nothing when no tab has that name, so the hidden tab is added
         ' only once. Inserting at Count places it last.
         If TabControl1.TabPages("TabPageDataInitialisation") Is Nothing Then
-            Dim InsertTabAtIndexNo As Integer = TabControl1.TabPages.Count
-            TabControl1.TabPages.Insert(InsertTabAtIndexNo, TemporaryTab_DataInitialisation)
+            TabControl1.TabPages.Insert(TabControl1.TabPages.Count, TemporaryTab_DataInitialisation)
         End If
         TabControl1.SelectTab("TabPageDataInitialisation")
 

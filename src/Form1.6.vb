@@ -165,15 +165,7 @@ Public Class StringWalker
         Index = -1
     End Sub
 
-    Private m_Index As Integer
     Public Property Index As Integer
-        Get
-            Return m_Index
-        End Get
-        Set(value As Integer)
-            m_Index = value
-        End Set
-    End Property
     Public Function MoveNext() As Boolean
         If Index = _s.Length - 1 Then
             Return False

@@ -30,8 +30,6 @@ Public Class SearchDialog
     End Sub
 
     Private Sub SearchDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim DebugMode As Boolean
-
         'Only let the user pick from the tables that are downloadable
         ClientSearchRadioButton.Enabled = Form1.ClientsCheckBox.Checked
         SupplierSearchRadioButton.Enabled = Form1.SuppliersCheckBox.Checked
@@ -74,9 +72,8 @@ Public Class SearchDialog
         ' checked above.
         DateRangeCheckBox_CheckedChanged(Nothing, Nothing)
 
-        DebugMode = Form1.DebugMode
-        TestButton.Visible = DebugMode
-        TestSearchStringTextBox.Visible = DebugMode
+        TestButton.Visible = Form1.DebugMode
+        TestSearchStringTextBox.Visible = Form1.DebugMode
     End Sub
 
     Private Sub DateRangeCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateRangeCheckBox.CheckedChanged

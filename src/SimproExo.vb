@@ -246,7 +246,6 @@ Module SimproExo
                 Dim sIncomeAccount As String = D.income_account
                 Dim sExpenseAccount As String = D.expense_account
                 Dim iDepartmentID As Integer = D.cost_centre_id
-                Dim sCostCentreID As String = iDepartmentID.ToString
 
                 If Form1.AddCompanyIDtoDept = True Then
                     sStockCode = GetStockcodeFromDepartment(sDepartment, SelectedCompanyNo)
@@ -263,7 +262,7 @@ Module SimproExo
                 End If
 
                 ' Adds whatever AddNewDepartment returned, which is 0 on any error.
-                iCount += AddNewDepartment(Form1.EXOSQLConnectionString, sStockCode, sDepartment, sIncomeAccount, sExpenseAccount, CInt(sCostCentreID), iDepartmentBatchNo)
+                iCount += AddNewDepartment(Form1.EXOSQLConnectionString, sStockCode, sDepartment, sIncomeAccount, sExpenseAccount, iDepartmentID, iDepartmentBatchNo)
 
             Next
 
@@ -1114,7 +1113,7 @@ Module SimproExo
             If sResult = "" And bExport = True And bSkip = False And RestockValid = True Then
                 iTaxSeqno = GetCreditorTaxRateFromAmounts(Form1.EXOSQLConnectionString, CDbl(sRestockingAmountExTax), CDbl(sRestockingAmountIncTax), sResult)
                 If Len(sResult) > 0 Then
-                    sResult = "Restock Fee on Creditor Transaction has an Invalid Tax amount: GST Ex:$" & sRestockingAmountExTax.ToString & " GST Inc:$" & sRestockingAmountIncTax.ToString
+                    sResult = "Restock Fee on Creditor Transaction has an Invalid Tax amount: GST Ex:$" & sRestockingAmountExTax & " GST Inc:$" & sRestockingAmountIncTax
                 End If
             End If
 
@@ -1234,11 +1233,11 @@ Module SimproExo
                 End If
 
                 If bExport = True Or bSkip = True Then
-                    Flag_SupplierInvoice(sAccPayReceiptID.ToString, sSimPROType, CompanyNo)
+                    Flag_SupplierInvoice(sAccPayReceiptID, sSimPROType, CompanyNo)
                 End If
             Else
                 If bSkip = True Then
-                    Flag_SupplierInvoice(sAccPayReceiptID.ToString, sSimPROType, CompanyNo)
+                    Flag_SupplierInvoice(sAccPayReceiptID, sSimPROType, CompanyNo)
                 Else
                     sExceptionMessage = sRecordType & " No: " & sAccPayInvoiceNo & " Supplier: " & sAccPayContactID & " " & sAccPayContactName & " Date: " & dtDateIssued.ToShortDateString & " Exception: " & sResult & vbNewLine
 
@@ -1498,9 +1497,7 @@ Module SimproExo
 
         Dim cStatus As Char = GetEXOPeriodStatus(Form1.EXOSQLConnectionString, PeriodSeqno, ledger)
 
-        Dim Result As Boolean = (AccNo >= 0 And cStatus = "N" And (iAge = 0 Or Form1.CurrentPeriodOnly = False))
-
-        Return Result
+        Return (AccNo >= 0 And cStatus = "N" And (iAge = 0 Or Form1.CurrentPeriodOnly = False))
 
     End Function
 
@@ -1658,9 +1655,7 @@ Module SimproExo
         If PostResults Is Nothing Then Return ""
         sSimPROID = PostResults.Result
 
-        Dim SimPROID As String = SetDebtorSimPROID(SQLConnectionString, DrAccNo, "CLI" & sSimPROID)
-
-        Return SimPROID
+        Return SetDebtorSimPROID(SQLConnectionString, DrAccNo, "CLI" & sSimPROID)
 
     End Function
 
@@ -1804,9 +1799,7 @@ Module SimproExo
         If PostResults Is Nothing Then Return ""
         sSimPROID = PostResults.Result
 
-        Dim SimPROID As String = SetCreditorSimPROID(SQLConnectionString, CrAccNo, "SUP" & sSimPROID)
-
-        Return SimPROID
+        Return SetCreditorSimPROID(SQLConnectionString, CrAccNo, "SUP" & sSimPROID)
 
     End Function
     ''' <summary>
